@@ -240,7 +240,7 @@ Public Class BFPCSetupConvertor
     ''' </summary>
     Private Sub DeletetableBFPeerCounselorRow(ByVal BFPeerCounselorList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of BFPeerCounselor), _
                                                    ByVal tableBFPeerCounselor As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorDataTable)
-        For Each BFPeerCounselor As BFPeerCounselor In BFPeerCounselorList
+        For Each BFPeerCounselor As BFPeerCounselor In If(BFPeerCounselorList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of BFPeerCounselor))
 
             Dim del_rowBFPeerCounselor As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorRow
             del_rowBFPeerCounselor = tableBFPeerCounselor.FindByID(BFPeerCounselor.ID)
@@ -274,7 +274,7 @@ Public Class BFPCSetupConvertor
     ''' </summary>
     Private Sub LoadBFPeerCounselorList(ByVal tableBFPeerCounselor As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorDataTable)
 
-        For Each obj As BFPeerCounselor In Me._entity.BFPeerCounselorList
+        For Each obj As BFPeerCounselor In If(Me._entity.BFPeerCounselorList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of BFPeerCounselor))
 
             ' Select Case True takes the first true case. An object flagged both new and
             ' changed goes only through the isNew branch, which also stamps ModifyDt.
@@ -385,7 +385,7 @@ Public Class BFPCSetupConvertor
 
     Private Sub DeletetableBFPeerCounselorDetailRow(ByVal BFPeerCounselorDetailList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of BFPeerCounselorDetail), _
                                                    ByVal tableBFPeerCounselorDetail As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorDetailDataTable)
-        For Each BFPeerCounselorDetail As BFPeerCounselorDetail In BFPeerCounselorDetailList
+        For Each BFPeerCounselorDetail As BFPeerCounselorDetail In If(BFPeerCounselorDetailList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of BFPeerCounselorDetail))
             Dim del_rowBFPeerCounselorDetail As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorDetailRow
             del_rowBFPeerCounselorDetail = tableBFPeerCounselorDetail.FindByID(BFPeerCounselorDetail.ID)
             If Not del_rowBFPeerCounselorDetail Is Nothing Then
@@ -409,7 +409,7 @@ Public Class BFPCSetupConvertor
                                               ByVal BFPeerCounselorDetailDeletedList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of BFPeerCounselorDetail), _
                                               ByVal tableBFPeerCounselorDetail As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorDetailDataTable)
 
-        For Each obj As BFPeerCounselorDetail In BFPeerCounselorDetailList
+        For Each obj As BFPeerCounselorDetail In If(BFPeerCounselorDetailList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of BFPeerCounselorDetail))
 
             Select Case True
                 Case obj.isNew

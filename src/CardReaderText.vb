@@ -465,7 +465,7 @@ Imports TALMEBEX.Services.SystemAdministration.Datasets
        ''' row that was only added.
        ''' </summary>
        Private Sub DeletetableBloodRiskValueRow(ByVal BloodRiskValueList As ServiceList(Of BloodRiskValue), ByVal tableBloodRiskValue As BloodWorkRiskValueDataSet.BloodRiskValueDataTable)
-           For Each objBloodRiskValue As BloodRiskValue In BloodRiskValueList
+           For Each objBloodRiskValue As BloodRiskValue In If(BloodRiskValueList, New ServiceList(Of BloodRiskValue))
                Dim rowBloodRiskValue As BloodWorkRiskValueDataSet.BloodRiskValueRow = tableBloodRiskValue.FindByID(objBloodRiskValue.ID)
                If rowBloodRiskValue IsNot Nothing Then
                    rowBloodRiskValue.Delete()
@@ -484,7 +484,7 @@ Imports TALMEBEX.Services.SystemAdministration.Datasets
        ''' to a database here.
        ''' </summary>
        Private Sub LoadBloodRiskValueList(ByVal tableBloodRiskValue As BloodWorkRiskValueDataSet.BloodRiskValueDataTable)
-           For Each objBloodRiskValue As BloodRiskValue In _entity.BloodRiskValueList
+           For Each objBloodRiskValue As BloodRiskValue In If(_entity.BloodRiskValueList, New ServiceList(Of BloodRiskValue))
 
                ' Cases are tested in order and only the first true one runs, so an object flagged
                ' both new and changed goes through the new branch alone. An object with neither
@@ -541,7 +541,7 @@ Imports TALMEBEX.Services.SystemAdministration.Datasets
        ''' <summary>
        ''' Both lists start empty so loading can add to them without a null check. WCF
        ''' deserialization does not run this constructor, so a message that omits a list leaves it
-       ''' Nothing, and the converter's For Each over it would then fail.
+       ''' Nothing, which the converter's write-back treats as an empty list.
        ''' </summary>
        Public Sub New()
            _BloodRiskValueList = New ServiceList(Of BloodRiskValue)
@@ -847,7 +847,7 @@ Imports TALMEBEX.Services.SystemAdministration.Datasets
        ''' Looks up each deleted object by ID; a missing row is skipped.
        ''' </summary>
        Private Sub DeletetableCardReaderTextRow(ByVal CardReaderTextList As ServiceList(Of CardReaderText), ByVal tableCardReaderText As CardReaderTextDataset.CardReaderTextDataTable)
-           For Each objCardReaderText As CardReaderText In CardReaderTextList
+           For Each objCardReaderText As CardReaderText In If(CardReaderTextList, New ServiceList(Of CardReaderText))
                Dim rowCardReaderText As CardReaderTextDataset.CardReaderTextRow = tableCardReaderText.FindByID(objCardReaderText.ID)
                If rowCardReaderText IsNot Nothing Then
                    rowCardReaderText.Delete()
@@ -862,7 +862,7 @@ Imports TALMEBEX.Services.SystemAdministration.Datasets
        End Sub
 
        Private Sub LoadCardReaderTextList(ByVal tableCardReaderText As CardReaderTextDataset.CardReaderTextDataTable)
-           For Each objCardReaderText As CardReaderText In _entity.CardReaderTextList
+           For Each objCardReaderText As CardReaderText In If(_entity.CardReaderTextList, New ServiceList(Of CardReaderText))
 
                Select Case True
                    ' Only the first true case runs; a new object with an existing row is updated

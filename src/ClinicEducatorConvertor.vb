@@ -109,7 +109,7 @@ Public Class ClinicEducatorConvertor
     ''' no error.
     ''' </summary>
     Private Sub DeletetableClinicEducatorRow(ClinicEducatorList As ServiceList(Of ClinicEducator), ByVal tableClinicEducator As ClinicEducatorDataset.ClinicEducatorDataTable)
-        For Each obj As ClinicEducator In ClinicEducatorList
+        For Each obj As ClinicEducator In If(ClinicEducatorList, New ServiceList(Of ClinicEducator))
 
             Dim row As ClinicEducatorDataset.ClinicEducatorRow
 
@@ -130,7 +130,7 @@ Public Class ClinicEducatorConvertor
     End Sub
 
     Private Sub LoadClinicEducatorList(ByVal tableClinicEducator As ClinicEducatorDataset.ClinicEducatorDataTable)
-        For Each obj As ClinicEducator In _entity.ClinicEducatorList
+        For Each obj As ClinicEducator In If(_entity.ClinicEducatorList, New ServiceList(Of ClinicEducator))
             Dim bAddObject As Boolean = True
 
             ' bAddObject is always True, so this tests obj.isNew. A new object whose ID already

@@ -40,8 +40,8 @@ Public Class ClinicRosterDatasetConvertor
 
   ''' <summary>
   ''' Only changes the in-memory tables by adding, overwriting or marking rows for deletion.
-  ''' Nothing reaches the database until the dataset goes through an adapter's Update. The
-  ''' entity's lists must not be Nothing.
+  ''' Nothing reaches the database until the dataset goes through an adapter's Update. A
+  ''' Nothing list is treated as empty.
   ''' </summary>
   Public Overridable Sub LoadCollectionIntoDataset(ByVal thisDataset As TALMEBEX.Services.SystemAdministration.Datasets.ClinicRosterDataset, ByVal entity As ClinicRosterDatasetEntity)
 
@@ -104,7 +104,7 @@ Public Class ClinicRosterDatasetConvertor
   End Sub
 
   Private Sub DeletetableClinicRosterFamilyRow(ByVal ClinicRosterFamilyList As ServiceList(Of ClinicRosterFamily), ByVal tableClinicRosterFamily As ClinicRosterDataset.ClinicRosterFamilyDataTable)
-    For Each obj As ClinicRosterFamily In ClinicRosterFamilyList
+    For Each obj As ClinicRosterFamily In If(ClinicRosterFamilyList, New ServiceList(Of ClinicRosterFamily))
       Dim row As ClinicRosterDataset.ClinicRosterFamilyRow
       ' IDs not in the table are skipped. Delete removes a row still in the Added state outright
       ' and only marks other rows Deleted, so the adapter issues the database delete.
@@ -131,7 +131,7 @@ Public Class ClinicRosterDatasetConvertor
 
     ' Deletes run after this loop, so an ID found in both the list and the deleted list ends up
     ' deleted.
-    For Each obj As ClinicRosterFamily In _entity.ClinicRosterFamilyList
+    For Each obj As ClinicRosterFamily In If(_entity.ClinicRosterFamilyList, New ServiceList(Of ClinicRosterFamily))
       ' The If/ElseIf lets isNew win: a new object that is also changed takes only the add path.
       ' Objects that are neither new nor changed leave their row untouched.
       If filterTypeAdd = obj.isNew Then
@@ -209,7 +209,7 @@ Public Class ClinicRosterDatasetConvertor
   End Sub
 
   Private Sub DeletetableClinicRosterMemberRow(ByVal ClinicRosterMemberList As ServiceList(Of ClinicRosterMember), ByVal tableClinicRosterMember As ClinicRosterDataset.ClinicRosterMemberDataTable)
-    For Each obj As ClinicRosterMember In ClinicRosterMemberList
+    For Each obj As ClinicRosterMember In If(ClinicRosterMemberList, New ServiceList(Of ClinicRosterMember))
       Dim row As ClinicRosterDataset.ClinicRosterMemberRow
       row = tableClinicRosterMember.FindByID(obj.ID)
       If Not row Is Nothing Then
@@ -230,7 +230,7 @@ Public Class ClinicRosterDatasetConvertor
     Dim filterTypeChange As Boolean = True
 
     ' Same add, change and delete rules as for families.
-    For Each obj As ClinicRosterMember In _entity.ClinicRosterMemberList
+    For Each obj As ClinicRosterMember In If(_entity.ClinicRosterMemberList, New ServiceList(Of ClinicRosterMember))
       If filterTypeAdd = obj.isNew Then
         Dim row As ClinicRosterDataset.ClinicRosterMemberRow
 
@@ -337,7 +337,7 @@ Public Class ClinicRosterDatasetConvertor
   End Sub
 
   Private Sub DeletetableForwardFacingIDRow(ByVal ForwardFacingIDList As ServiceList(Of ForwardFacingID), ByVal tableForwardFacingID As ClinicRosterDataset.ForwardFacingIDDataTable)
-    For Each obj As ForwardFacingID In ForwardFacingIDList
+    For Each obj As ForwardFacingID In If(ForwardFacingIDList, New ServiceList(Of ForwardFacingID))
       Dim row As ClinicRosterDataset.ForwardFacingIDRow
       row = tableForwardFacingID.FindByID(obj.ID)
       If Not row Is Nothing Then
@@ -358,7 +358,7 @@ Public Class ClinicRosterDatasetConvertor
     Dim filterTypeChange As Boolean = True
 
     ' Same add, change and delete rules as for families.
-    For Each obj As ForwardFacingID In _entity.ForwardFacingIDList
+    For Each obj As ForwardFacingID In If(_entity.ForwardFacingIDList, New ServiceList(Of ForwardFacingID))
       If filterTypeAdd = obj.isNew Then
         Dim row As ClinicRosterDataset.ForwardFacingIDRow
 

@@ -92,7 +92,7 @@ Public Class ClinicStaffingProfileConvertor
 	''' removes it outright; any other row is only marked Deleted.
 	''' </summary>
 	Private Sub DeletetableClinicStaffingRow(ByVal ClinicStaffingList As ServiceList(Of ClinicStaffing), ByVal tableClinicStaffing As ClinicStaffingProfileDataset.ClinicStaffingDataTable)
-		For Each obj As ClinicStaffing In ClinicStaffingList
+		For Each obj As ClinicStaffing In If(ClinicStaffingList, New ServiceList(Of ClinicStaffing))
 			Dim row As ClinicStaffingProfileDataset.ClinicStaffingRow = tableClinicStaffing.FindByID(obj.ID)
 			If (row IsNot Nothing) Then row.Delete()
 		Next
@@ -104,7 +104,7 @@ Public Class ClinicStaffingProfileConvertor
 	End Sub
 
 	Private Sub LoadClinicStaffingList(ByVal tableClinicStaffing As ClinicStaffingProfileDataset.ClinicStaffingDataTable)
-		For Each obj As ClinicStaffing In _entity.ClinicStaffingList
+		For Each obj As ClinicStaffing In If(_entity.ClinicStaffingList, New ServiceList(Of ClinicStaffing))
 			' The first true case wins, so an item flagged both new and changed is handled as
 			' new.
 			Select Case True

@@ -469,7 +469,7 @@ Public Class EmergencyPrepConvertor
     ''' point at it.
     ''' </summary>
     Private Sub DeletetableFIRow(ByVal FIList As ServiceList(Of FI), ByVal tableFI As EmergencyPrepDataSet.FIDataTable)
-        For Each obj In FIList
+        For Each obj In If(FIList, New ServiceList(Of FI))
             Dim row As EmergencyPrepDataSet.FIRow = tableFI.FindByID(obj.ID)
 
             If Not (row Is Nothing) Then
@@ -501,7 +501,7 @@ Public Class EmergencyPrepConvertor
     ''' </summary>
     Private Sub LoadFIList(ByVal tableFI As EmergencyPrepDataSet.FIDataTable)
 
-        For Each obj In _entity.FIList
+        For Each obj In If(_entity.FIList, New ServiceList(Of FI))
 
             ' Select Case True takes the first true case, so an object flagged both new and
             ' changed is handled as new. An object that is neither leaves its FI row untouched.
@@ -631,7 +631,7 @@ Public Class EmergencyPrepConvertor
     ''' Rows are matched by ID across the whole grouping table, and an ID with no row is skipped.
     ''' </summary>
     Private Sub DeletetableMFIGroupingRow(ByVal MFIGroupingList As ServiceList(Of MFIGrouping), ByVal tableMFIGrouping As EmergencyPrepDataSet.MFIGroupingDataTable)
-        For Each obj In MFIGroupingList
+        For Each obj In If(MFIGroupingList, New ServiceList(Of MFIGrouping))
             Dim row As EmergencyPrepDataSet.MFIGroupingRow = tableMFIGrouping.FindByID(obj.ID)
 
             If Not (row Is Nothing) Then
@@ -657,7 +657,7 @@ Public Class EmergencyPrepConvertor
     ''' </summary>
     Private Sub LoadMFIGroupingList(ByVal MFIGroupingList As ServiceList(Of MFIGrouping), ByVal MFIGroupingDeletedList As ServiceList(Of MFIGrouping), ByVal tableMFIGrouping As EmergencyPrepDataSet.MFIGroupingDataTable)
 
-        For Each obj In MFIGroupingList
+        For Each obj In If(MFIGroupingList, New ServiceList(Of MFIGrouping))
 
             Select Case True
                 ' A new grouping whose ID already has a row is updated rather than added, which

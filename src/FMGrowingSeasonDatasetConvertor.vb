@@ -242,7 +242,7 @@ Public Class FMGrowingSeasonDatasetConvertor
     End Sub
 
     Private Sub DeletetableFMGrowingSeasonRow(ByVal FMGrowingSeasonList As Base.BusinessObjects.ServiceList(Of FMGrowingSeason), ByVal tableFMGrowingSeason As FMGrowingSeasonDataset.FMGrowingSeasonDataTable)
-        For Each obj As FMGrowingSeason In FMGrowingSeasonList
+        For Each obj As FMGrowingSeason In If(FMGrowingSeasonList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of FMGrowingSeason))
             Dim row As FMGrowingSeasonDataset.FMGrowingSeasonRow = tableFMGrowingSeason.FindByID(obj.ID)
             If Not row Is Nothing Then
                 ' Child rows are fetched and deleted while the parent row is still intact. Headers
@@ -265,7 +265,7 @@ Public Class FMGrowingSeasonDatasetConvertor
         Next
     End Sub
     Private Sub LoadFMGrowingSeasonList(ByVal tableFMGrowingSeason As FMGrowingSeasonDataset.FMGrowingSeasonDataTable)
-        For Each _obj As FMGrowingSeason In _entity.FMGrowingSeasonList
+        For Each _obj As FMGrowingSeason In If(_entity.FMGrowingSeasonList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of FMGrowingSeason))
             ' Select Case True runs only the first case that holds, so an object flagged both new
             ' and changed takes the insert path, and one that is neither new nor changed leaves
             ' its own row untouched.
@@ -357,7 +357,7 @@ Public Class FMGrowingSeasonDatasetConvertor
     ''' Removes only the rows whose IDs appear in the deleted list; IDs never saved are ignored.
     ''' </summary>
     Private Sub DeletetableFMGrowingSeasonCountyRow(ByVal FMGrowingSeasonCountyList As Base.BusinessObjects.ServiceList(Of FMGrowingSeasonCounty), ByVal tableFMGrowingSeasonCounty As FMGrowingSeasonDataset.FMGrowingSeasonCountyDataTable)
-        For Each obj As FMGrowingSeasonCounty In FMGrowingSeasonCountyList
+        For Each obj As FMGrowingSeasonCounty In If(FMGrowingSeasonCountyList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of FMGrowingSeasonCounty))
             Dim row As FMGrowingSeasonDataset.FMGrowingSeasonCountyRow = tableFMGrowingSeasonCounty.FindByID(obj.ID)
             If Not row Is Nothing Then
                 row.Delete()
@@ -370,7 +370,7 @@ Public Class FMGrowingSeasonDatasetConvertor
         Next
     End Sub
     Private Sub LoadFMGrowingSeasonCountyList(ByVal FMGrowingSeasonCountyList As Base.BusinessObjects.ServiceList(Of FMGrowingSeasonCounty), ByVal FMGrowingSeasonCountyDeletedList As Base.BusinessObjects.ServiceList(Of FMGrowingSeasonCounty), ByVal tableFMGrowingSeasonCounty As FMGrowingSeasonDataset.FMGrowingSeasonCountyDataTable)
-        For Each _obj As FMGrowingSeasonCounty In FMGrowingSeasonCountyList
+        For Each _obj As FMGrowingSeasonCounty In If(FMGrowingSeasonCountyList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of FMGrowingSeasonCounty))
             Select Case True
                 Case _obj.isNew
                     Dim row As FMGrowingSeasonDataset.FMGrowingSeasonCountyRow = tableFMGrowingSeasonCounty.FindByID(_obj.ID)
@@ -477,7 +477,7 @@ Public Class FMGrowingSeasonDatasetConvertor
     End Sub
 
     Private Sub DeletetableFMAgencyGrowingSeasonHeaderRow(ByVal FMAgencyGrowingSeasonHeaderList As Base.BusinessObjects.ServiceList(Of FMAgencyGrowingSeasonHeader), ByVal tableFMAgencyGrowingSeasonHeader As FMGrowingSeasonDataset.FMAgencyGrowingSeasonHeaderDataTable)
-        For Each obj As FMAgencyGrowingSeasonHeader In FMAgencyGrowingSeasonHeaderList
+        For Each obj As FMAgencyGrowingSeasonHeader In If(FMAgencyGrowingSeasonHeaderList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of FMAgencyGrowingSeasonHeader))
             Dim row As FMGrowingSeasonDataset.FMAgencyGrowingSeasonHeaderRow = tableFMAgencyGrowingSeasonHeader.FindByID(obj.ID)
             If Not row Is Nothing Then
                 ' Detail rows are deleted before their header so none are left pointing at a
@@ -494,7 +494,7 @@ Public Class FMGrowingSeasonDatasetConvertor
         Next
     End Sub
     Private Sub LoadFMAgencyGrowingSeasonHeaderList(ByVal FMAgencyGrowingSeasonHeaderList As Base.BusinessObjects.ServiceList(Of FMAgencyGrowingSeasonHeader), ByVal FMAgencyGrowingSeasonHeaderDeletedList As Base.BusinessObjects.ServiceList(Of FMAgencyGrowingSeasonHeader), ByVal tableFMAgencyGrowingSeasonHeader As FMGrowingSeasonDataset.FMAgencyGrowingSeasonHeaderDataTable)
-        For Each _obj As FMAgencyGrowingSeasonHeader In FMAgencyGrowingSeasonHeaderList
+        For Each _obj As FMAgencyGrowingSeasonHeader In If(FMAgencyGrowingSeasonHeaderList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of FMAgencyGrowingSeasonHeader))
             Select Case True
                 Case _obj.isNew
                     Dim row As FMGrowingSeasonDataset.FMAgencyGrowingSeasonHeaderRow = tableFMAgencyGrowingSeasonHeader.FindByID(_obj.ID)
@@ -596,7 +596,7 @@ Public Class FMGrowingSeasonDatasetConvertor
     End Sub
 
     Private Sub DeletetableFMAgencyGrowingSeasonDetailRow(ByVal FMAgencyGrowingSeasonDetailList As Base.BusinessObjects.ServiceList(Of FMAgencyGrowingSeasonDetail), ByVal tableFMAgencyGrowingSeasonDetail As FMGrowingSeasonDataset.FMAgencyGrowingSeasonDetailDataTable)
-        For Each obj As FMAgencyGrowingSeasonDetail In FMAgencyGrowingSeasonDetailList
+        For Each obj As FMAgencyGrowingSeasonDetail In If(FMAgencyGrowingSeasonDetailList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of FMAgencyGrowingSeasonDetail))
             Dim row As FMGrowingSeasonDataset.FMAgencyGrowingSeasonDetailRow = tableFMAgencyGrowingSeasonDetail.FindByID(obj.ID)
             If Not row Is Nothing Then
                 row.Delete()
@@ -613,7 +613,7 @@ Public Class FMGrowingSeasonDatasetConvertor
     ''' that have a row, then apply the deleted list.
     ''' </summary>
     Private Sub LoadFMAgencyGrowingSeasonDetailList(ByVal FMAgencyGrowingSeasonDetailList As Base.BusinessObjects.ServiceList(Of FMAgencyGrowingSeasonDetail), ByVal FMAgencyGrowingSeasonDetailDeletedList As Base.BusinessObjects.ServiceList(Of FMAgencyGrowingSeasonDetail), ByVal tableFMAgencyGrowingSeasonDetail As FMGrowingSeasonDataset.FMAgencyGrowingSeasonDetailDataTable)
-        For Each _obj As FMAgencyGrowingSeasonDetail In FMAgencyGrowingSeasonDetailList
+        For Each _obj As FMAgencyGrowingSeasonDetail In If(FMAgencyGrowingSeasonDetailList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of FMAgencyGrowingSeasonDetail))
             Select Case True
                 Case _obj.isNew
                     Dim row As FMGrowingSeasonDataset.FMAgencyGrowingSeasonDetailRow = tableFMAgencyGrowingSeasonDetail.FindByID(_obj.ID)

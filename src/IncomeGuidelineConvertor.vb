@@ -99,7 +99,7 @@ Public Class IncomeGuidelineConvertor
     End Sub
 
     Private Sub DeletetableIncomeGuidelineRow(ByVal IncomeGuidelineList As ServiceList(Of IncomeGuideline), ByVal tableIncomeGuideline As Datasets.IncomeGuidelinesDataset.IncomeGuidelineDataTable)
-        For Each obj As IncomeGuideline In IncomeGuidelineList
+        For Each obj As IncomeGuideline In If(IncomeGuidelineList, New ServiceList(Of IncomeGuideline))
             Dim row = tableIncomeGuideline.FindByID(obj.ID)
             If Not row Is Nothing Then
                 ' Delete removes a row added since the last AcceptChanges and marks any other row
@@ -117,7 +117,7 @@ Public Class IncomeGuidelineConvertor
 
     Private Sub LoadIncomeGuidelineList(ByVal tableIncomeGuideline As Datasets.IncomeGuidelinesDataset.IncomeGuidelineDataTable)
 
-        For Each obj As IncomeGuideline In _entity.IncomeGuidelineList
+        For Each obj As IncomeGuideline In If(_entity.IncomeGuidelineList, New ServiceList(Of IncomeGuideline))
 
             ' Cases are tried in order, so an object flagged both new and changed takes the isNew
             ' branch.

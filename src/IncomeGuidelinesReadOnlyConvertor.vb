@@ -78,7 +78,7 @@ Public Class IncomeGuidelinesReadOnlyConvertor
     End Sub
 
     Private Sub DeletetableIncomeGuidelineRORow(ByVal IncomeGuidelineROList As ServiceList(Of IncomeGuidelineRO), ByVal tableIncomeGuidelineRO As Datasets.IncomeGuidelinesReadOnlyDataset.IncomeGuidelineRODataTable)
-        For Each obj As IncomeGuidelineRO In IncomeGuidelineROList
+        For Each obj As IncomeGuidelineRO In If(IncomeGuidelineROList, New ServiceList(Of IncomeGuidelineRO))
             Dim row = tableIncomeGuidelineRO.FindByID(obj.ID)
             ' Delete removes a row added since the last AcceptChanges and marks any other row as
             ' deleted.
@@ -97,7 +97,7 @@ Public Class IncomeGuidelinesReadOnlyConvertor
 
         Private Sub LoadIncomeGuidelineROList(ByVal tableIncomeGuidelineRO As Datasets.IncomeGuidelinesReadOnlyDataset.IncomeGuidelineRODataTable)
 
-            For Each obj As IncomeGuidelineRO In _entity.IncomeGuidelineROList
+            For Each obj As IncomeGuidelineRO In If(_entity.IncomeGuidelineROList, New ServiceList(Of IncomeGuidelineRO))
 
                 ' Cases are tried in order, so an object flagged both new and changed takes the
                 ' isNew branch.

@@ -106,7 +106,7 @@ Public Class InterviewStarterConvertor
     End Sub
 
     Private Sub DeletetableInterviewStarterRow(ByVal InterviewStarterList As ServiceList(Of InterviewStarter), ByVal tableInterviewStarter As InterviewStartersDataset.InterviewStarterDataTable)
-        For Each item As InterviewStarter In InterviewStarterList
+        For Each item As InterviewStarter In If(InterviewStarterList, New ServiceList(Of InterviewStarter))
             ' Items whose ID has no row are skipped.
             Dim row As InterviewStartersDataset.InterviewStarterRow = tableInterviewStarter.FindByID(item.ID)
             If row IsNot Nothing Then row.Delete()
@@ -125,7 +125,7 @@ Public Class InterviewStarterConvertor
     Private Sub LoadInterviewStarterList(ByVal tableInterviewStarter As InterviewStartersDataset.InterviewStarterDataTable)
 
         'process the InterviewStarterList property of the collection
-        For Each item As InterviewStarter In _Entity.InterviewStarterList
+        For Each item As InterviewStarter In If(_Entity.InterviewStarterList, New ServiceList(Of InterviewStarter))
             'process the insert/update for the table based on status
             Select Case True
                 ' Select Case True runs only the first true case, so an item flagged both new

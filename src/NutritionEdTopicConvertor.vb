@@ -123,7 +123,7 @@ Public Class NutritionEdTopicConvertor
     ''' Deleted.
     ''' </summary>
     Private Sub DeletetableNutritionEducationTopicRow(ByVal NutritionEducationTopicList As ServiceList(Of NutritionEducationTopic), ByVal tableNutritionEducationTopic As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEdTopicsDataset.NutritionEducationTopicDataTable)
-        For Each obj As NutritionEducationTopic In NutritionEducationTopicList
+        For Each obj As NutritionEducationTopic In If(NutritionEducationTopicList, New ServiceList(Of NutritionEducationTopic))
             Dim row As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEdTopicsDataset.NutritionEducationTopicRow = tableNutritionEducationTopic.FindByID(obj.ID)
             If row IsNot Nothing Then row.Delete()
         Next
@@ -140,7 +140,7 @@ Public Class NutritionEdTopicConvertor
     ''' therefore ends with its row deleted, or removed if it was just added.
     ''' </summary>
     Private Sub LoadNutritionEducationTopicList(ByVal tableNutritionEducationTopic As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEdTopicsDataset.NutritionEducationTopicDataTable)
-        For Each obj As NutritionEducationTopic In _entity.NutritionEducationTopicList
+        For Each obj As NutritionEducationTopic In If(_entity.NutritionEducationTopicList, New ServiceList(Of NutritionEducationTopic))
             ' Select Case True runs the first case that is true, so an item flagged both new
             ' and changed takes the new path. An item with neither flag leaves its row as it
             ' is.

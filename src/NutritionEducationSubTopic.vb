@@ -214,7 +214,7 @@ Public Class NutritionEducationSubTopicConvertor
                     , ByVal tableSubTopicNutritionEducationTopic As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEducationSubTopicDataset.SubTopicNutritionEducationTopicDataTable _
                     )
 
-        For Each obj As SubTopicNutritionEducationTopic In SubTopicNutritionEducationTopicList
+        For Each obj As SubTopicNutritionEducationTopic In If(SubTopicNutritionEducationTopicList, New ServiceList(Of SubTopicNutritionEducationTopic))
             Dim row As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEducationSubTopicDataset.SubTopicNutritionEducationTopicRow
             ' An item in the deleted list with no row in the table is skipped without error.
             row = tableSubTopicNutritionEducationTopic.FindByID(obj.ID)
@@ -255,7 +255,7 @@ Public Class NutritionEducationSubTopicConvertor
 
         ' Only the current list is walked here. Items in the deleted list are handled once at
         ' the end, after every add and update.
-        For Each objSubTopicNutritionEducationTopic As SubTopicNutritionEducationTopic In _entity.SubTopicNutritionEducationTopicList
+        For Each objSubTopicNutritionEducationTopic As SubTopicNutritionEducationTopic In If(_entity.SubTopicNutritionEducationTopicList, New ServiceList(Of SubTopicNutritionEducationTopic))
             Dim createRow As Boolean = True
             ' createRow is always True, so this test is simply whether the object is new. A
             ' new object whose ID already has a row in the table overwrites that row instead
@@ -409,7 +409,7 @@ Public Class NutritionEducationSubTopicConvertor
                     , ByVal tableNutritionEducationSubTopic As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEducationSubTopicDataset.NutritionEducationSubTopicDataTable _
                     )
 
-        For Each obj As NutritionEducationSubTopic In NutritionEducationSubTopicList
+        For Each obj As NutritionEducationSubTopic In If(NutritionEducationSubTopicList, New ServiceList(Of NutritionEducationSubTopic))
             Dim row As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEducationSubTopicDataset.NutritionEducationSubTopicRow
             row = tableNutritionEducationSubTopic.FindByID(obj.ID)
             If row IsNot Nothing Then
@@ -449,7 +449,7 @@ Public Class NutritionEducationSubTopicConvertor
 
         ' Subtopics are written first, and then each one's counseling points, so a counseling
         ' point is always written after its parent row exists.
-        For Each objNutritionEducationSubTopic As NutritionEducationSubTopic In NutritionEducationSubTopicList
+        For Each objNutritionEducationSubTopic As NutritionEducationSubTopic In If(NutritionEducationSubTopicList, New ServiceList(Of NutritionEducationSubTopic))
             Dim createRow As Boolean = True
             If createRow = objNutritionEducationSubTopic.isNew Then
                 'Add
@@ -592,7 +592,7 @@ Public Class NutritionEducationSubTopicConvertor
 
         ' Leaf level: there are no child rows to remove first, and IDs with no row are
         ' ignored.
-        For Each obj As NutritionEducationCounselingPoint In NutritionEducationCounselingPointList
+        For Each obj As NutritionEducationCounselingPoint In If(NutritionEducationCounselingPointList, New ServiceList(Of NutritionEducationCounselingPoint))
             Dim row As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEducationSubTopicDataset.NutritionEducationCounselingPointRow
             row = tableNutritionEducationCounselingPoint.FindByID(obj.ID)
             If row IsNot Nothing Then
@@ -628,7 +628,7 @@ Public Class NutritionEducationSubTopicConvertor
 
         ' Counseling points are written from the list in its own order, and the table receives
         ' new rows in that order.
-        For Each objNutritionEducationCounselingPoint As NutritionEducationCounselingPoint In NutritionEducationCounselingPointList
+        For Each objNutritionEducationCounselingPoint As NutritionEducationCounselingPoint In If(NutritionEducationCounselingPointList, New ServiceList(Of NutritionEducationCounselingPoint))
             Dim createRow As Boolean = True
             ' A new counseling point overwrites an existing row with the same ID rather than
             ' adding a duplicate key.
@@ -728,7 +728,7 @@ End Class
         End Get
         Set(ByVal Value As ServiceList(Of SubTopicNutritionEducationTopic))
             ' Replacing the list replaces the object the convertor will walk. Setting Nothing
-            ' here would make LoadCollectionIntoDataset fail when it iterates.
+            ' here makes LoadCollectionIntoDataset treat the list as empty.
             _SubTopicNutritionEducationTopicList = Value
         End Set
     End Property
@@ -738,8 +738,8 @@ End Class
             Return _SubTopicNutritionEducationTopicDeletedList
         End Get
         Set(ByVal Value As ServiceList(Of SubTopicNutritionEducationTopic))
-            ' Setting Nothing would make the final deletion pass fail, because the convertor
-            ' iterates this list without a null check.
+            ' Setting Nothing makes the final deletion pass treat the list as empty, so it
+            ' deletes no rows.
             _SubTopicNutritionEducationTopicDeletedList = Value
         End Set
     End Property

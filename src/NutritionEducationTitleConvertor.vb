@@ -131,7 +131,7 @@ Public Class NutritionEducationTitleConvertor
         ' Delete on a row added since the last AcceptChanges removes it from the table at
         ' once. Any other row is only marked Deleted, so the adapter can remove it from the
         ' database.
-        For Each entityNutritionEdClass In NutritionEdClassList
+        For Each entityNutritionEdClass In If(NutritionEdClassList, New ServiceList(Of NutritionEdClass))
 
             ' get the dataset row via the PK
             Dim rowNutritionEdClass As NutritionEducationTitlesDataset.NutritionEdClassRow = tableNutritionEdClass.FindByID(entityNutritionEdClass.ID)
@@ -160,7 +160,7 @@ Public Class NutritionEducationTitleConvertor
 
         ' loop all NutritionEdClasss within the Entity's List property
         Dim obj As NutritionEdClass
-        For Each obj In _entity.NutritionEdClassList
+        For Each obj In If(_entity.NutritionEdClassList, New ServiceList(Of NutritionEdClass))
 
             ' Select Case True takes the first case that is true, so isNew wins over
             ' isChanged. An object that is neither new nor changed writes nothing.

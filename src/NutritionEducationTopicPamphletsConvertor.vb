@@ -115,7 +115,7 @@ Public Class NutritionEducationTopicPamphletsConvertor
     ''' without error.
     ''' </summary>
     Private Sub DeletetableNETopicPamphletRow(ByVal NETopicPamphletList As ServiceList(Of NETopicPamphlet), ByVal tableNETopicPamphlet As NETopicPamphletDataTable)
-        For Each obj As NETopicPamphlet In NETopicPamphletList
+        For Each obj As NETopicPamphlet In If(NETopicPamphletList, New ServiceList(Of NETopicPamphlet))
             Dim row As NETopicPamphletRow = tableNETopicPamphlet.FindByID(obj.ID)
             If row IsNot Nothing Then
                 row.Delete()
@@ -141,7 +141,7 @@ Public Class NutritionEducationTopicPamphletsConvertor
     ''' <remarks></remarks>
     Private Sub LoadNETopicPamphletList(ByVal tableNETopicPamphlet As NETopicPamphletDataTable)
         ' Check if anythere there should be delete from dataset
-        For Each obj As NETopicPamphlet In _entity.NETopicPamphletList
+        For Each obj As NETopicPamphlet In If(_entity.NETopicPamphletList, New ServiceList(Of NETopicPamphlet))
 
             ' Select Case True runs only the first case that is true, so an object flagged
             ' both new and changed takes the isNew path. Objects that are neither are left
@@ -201,7 +201,7 @@ Public Class NutritionEducationTopicPamphletsConvertor
     End Sub
 
     Private Sub DeletetableNETopicNutritionEducationTopicRow(ByVal NETopicNutritionEducationTopicList As ServiceList(Of NETopicNutritionEducationTopic), ByVal tableNETopicNutritionEducationTopic As NETopicNutritionEducationTopicDataTable)
-        For Each obj As NETopicNutritionEducationTopic In NETopicNutritionEducationTopicList
+        For Each obj As NETopicNutritionEducationTopic In If(NETopicNutritionEducationTopicList, New ServiceList(Of NETopicNutritionEducationTopic))
             Dim row As NETopicNutritionEducationTopicRow = tableNETopicNutritionEducationTopic.FindByID(obj.ID)
             If row IsNot Nothing Then
                 row.Delete()
@@ -223,7 +223,7 @@ Public Class NutritionEducationTopicPamphletsConvertor
     ''' <remarks></remarks>
     Private Sub LoadNETopicNutritionEducationTopicList(ByVal tableNETopicNutritionEducationTopic As NETopicNutritionEducationTopicDataTable)
         ' Check if anythere there should be delete from dataset
-        For Each obj As NETopicNutritionEducationTopic In _entity.NETopicNutritionEducationTopicList
+        For Each obj As NETopicNutritionEducationTopic In If(_entity.NETopicNutritionEducationTopicList, New ServiceList(Of NETopicNutritionEducationTopic))
 
             ' Same rules as for pamphlets: new comes before changed, an existing row is
             ' overwritten, and a changed object with no row is skipped.

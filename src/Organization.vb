@@ -580,7 +580,7 @@ Public Class OrganizationConvertor
     ''' on a loaded row it only marks the row Deleted.
     ''' </summary>
     Private Sub DeletetableOrganizationRow(OrganizationList As ServiceList(Of Organization), tableOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationDataTable)
-        For Each rowOrganization As Organization In OrganizationList
+        For Each rowOrganization As Organization In If(OrganizationList, New ServiceList(Of Organization))
             Dim tableOrganizationrow As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationRow = tableOrganization.FindByID(rowOrganization.ID)
             If Not (tableOrganizationrow Is Nothing) Then
                 DeletetableClinicOrganizationRow(tableOrganizationrow.GetClinicOrganizationRows())
@@ -603,7 +603,7 @@ Public Class OrganizationConvertor
     ''' Because deletions run last, an ID present in both lists ends up deleted.
     ''' </summary>
     Private Sub LoadOrganizationList(tableOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationDataTable)
-        For Each rowOrganization As Organization In _entity.OrganizationList
+        For Each rowOrganization As Organization In If(_entity.OrganizationList, New ServiceList(Of Organization))
 
             ' Select Case True takes the first true case, so an object flagged both new and
             ' changed is treated as new. An object with neither flag leaves its row untouched
@@ -685,7 +685,7 @@ Public Class OrganizationConvertor
     ''' the owning organization's links. IDs with no row are skipped.
     ''' </summary>
     Private Sub DeletetableClinicOrganizationRow(ClinicOrganizationList As ServiceList(Of ClinicOrganization), tableClinicOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationDataTable)
-        For Each rowClinicOrganization As ClinicOrganization In ClinicOrganizationList
+        For Each rowClinicOrganization As ClinicOrganization In If(ClinicOrganizationList, New ServiceList(Of ClinicOrganization))
             Dim tableClinicOrganizationrow As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationRow = tableClinicOrganization.FindByID(rowClinicOrganization.ID)
             If Not (tableClinicOrganizationrow Is Nothing) Then
                 tableClinicOrganizationrow.Delete()
@@ -708,7 +708,7 @@ Public Class OrganizationConvertor
     ''' run after all adds and updates.
     ''' </summary>
     Private Sub LoadClinicOrganizationList(ClinicOrganizationList As ServiceList(Of ClinicOrganization), ClinicOrganizationDeletedList As ServiceList(Of ClinicOrganization), tableClinicOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationDataTable)
-        For Each rowClinicOrganization As ClinicOrganization In ClinicOrganizationList
+        For Each rowClinicOrganization As ClinicOrganization In If(ClinicOrganizationList, New ServiceList(Of ClinicOrganization))
 
             Select Case True
                 Case rowClinicOrganization.isNew

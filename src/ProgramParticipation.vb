@@ -93,7 +93,7 @@ Public Class ProgramParticipationConvertor
     ''' item twice does nothing. FindByID looks up by the primary key of the table.
     ''' </summary>
     Private Sub DeletetableProgramTypeRow(ProgramTypeList As ServiceList(Of ProgramType), tableProgramType As Datasets.ProgramParticipationDataset.ProgramTypeDataTable)
-        For Each ProgramTypeElement As ProgramType In ProgramTypeList
+        For Each ProgramTypeElement As ProgramType In If(ProgramTypeList, New ServiceList(Of ProgramType))
             Dim ProgramTypeDelete As Datasets.ProgramParticipationDataset.ProgramTypeRow
             ProgramTypeDelete = tableProgramType.FindByID(ProgramTypeElement.ID)
             If Not ProgramTypeDelete Is Nothing Then
@@ -115,7 +115,7 @@ Public Class ProgramParticipationConvertor
         ' ischanged is always True, so the tests below mean isNew and isChanged. isNew is
         ' checked first, so an item with both flags set is handled as new.
         Dim ischanged = True
-        For Each ProgramTypeElement As ProgramType In _entity.ProgramTypeList
+        For Each ProgramTypeElement As ProgramType In If(_entity.ProgramTypeList, New ServiceList(Of ProgramType))
             If ischanged = ProgramTypeElement.isNew Then
                 Dim ProgramTypeUpdate As Datasets.ProgramParticipationDataset.ProgramTypeRow
                 ProgramTypeUpdate = tableProgramType.FindByID(ProgramTypeElement.ID)
@@ -212,7 +212,7 @@ Public Class ProgramParticipationDatasetEntity
     ''' <summary>
     ''' The lists start empty only for entities built locally. Deserialization skips this
     ''' constructor, so a missing list arrives as Nothing, and the For Each loops of the
-    ''' write-back throw on it.
+    ''' write-back treat it as empty.
     ''' </summary>
     Sub New()
         MyBase.New()

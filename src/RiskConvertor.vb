@@ -86,7 +86,7 @@ Public Class RiskConvertor
     End Sub
 
     Private Sub DeletetableParticipantRiskCodeRow(ByVal ParticipantRiskCodeList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ParticipantRiskCode), ByVal tableParticipantRiskCode As TALMEBEX.Services.SystemAdministration.Datasets.RiskDataset.ParticipantRiskCodeDataTable)
-        For Each entity As ParticipantRiskCode In ParticipantRiskCodeList
+        For Each entity As ParticipantRiskCode In If(ParticipantRiskCodeList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ParticipantRiskCode))
             ' A deleted entry with no matching row is skipped, so repeating a delete has no
             ' effect.
             Dim row As TALMEBEX.Services.SystemAdministration.Datasets.RiskDataset.ParticipantRiskCodeRow = tableParticipantRiskCode.FindByID(entity.ID)
@@ -108,7 +108,7 @@ Public Class RiskConvertor
 
     Private Sub LoadParticipantRiskCodeList(ByVal tableParticipantRiskCode As TALMEBEX.Services.SystemAdministration.Datasets.RiskDataset.ParticipantRiskCodeDataTable)
 
-        For Each obj As ParticipantRiskCode In _entity.ParticipantRiskCodeList
+        For Each obj As ParticipantRiskCode In If(_entity.ParticipantRiskCodeList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ParticipantRiskCode))
             ' Select Case True takes the first true flag. An object that is both new and changed
             ' follows the new branch. A new object whose ID already has a row updates that row
             ' instead of adding a second row with the same key.
@@ -188,7 +188,7 @@ Public Class RiskConvertor
     ''' deleted whichever code owns it.
     ''' </summary>
     Private Sub DeletetableParticipantRiskCodePriorityRow(ByVal ParticipantRiskCodePriorityList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ParticipantRiskCodePriority), ByVal tableParticipantRiskCodePriority As TALMEBEX.Services.SystemAdministration.Datasets.RiskDataset.ParticipantRiskCodePriorityDataTable)
-        For Each entity As ParticipantRiskCodePriority In ParticipantRiskCodePriorityList
+        For Each entity As ParticipantRiskCodePriority In If(ParticipantRiskCodePriorityList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ParticipantRiskCodePriority))
             Dim row As TALMEBEX.Services.SystemAdministration.Datasets.RiskDataset.ParticipantRiskCodePriorityRow = tableParticipantRiskCodePriority.FindByID(entity.ID)
             If Not row Is Nothing Then
                 row.Delete()
@@ -208,7 +208,7 @@ Public Class RiskConvertor
     ''' </summary>
     Private Sub LoadParticipantRiskCodePriorityList(ByVal ParticipantRiskCodePriorityList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ParticipantRiskCodePriority), ByVal ParticipantRiskCodePriorityDeletedList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ParticipantRiskCodePriority), ByVal tableParticipantRiskCodePriority As TALMEBEX.Services.SystemAdministration.Datasets.RiskDataset.ParticipantRiskCodePriorityDataTable)
 
-        For Each obj As ParticipantRiskCodePriority In ParticipantRiskCodePriorityList
+        For Each obj As ParticipantRiskCodePriority In If(ParticipantRiskCodePriorityList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ParticipantRiskCodePriority))
             Select Case True
                 Case obj.isNew
                     Dim row As TALMEBEX.Services.SystemAdministration.Datasets.RiskDataset.ParticipantRiskCodePriorityRow = tableParticipantRiskCodePriority.FindByID(obj.ID)

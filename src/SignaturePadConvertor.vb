@@ -85,7 +85,7 @@ Public Class SignaturePadConvertor
     ''' Deleted prompts with no matching row are skipped, so repeated deletes have no effect.
     ''' </summary>
     Private Sub DeletetableSignaturePadPromptRow(ByVal SignaturePadPromptList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of SignaturePadPrompt), ByVal tableSignaturePadPrompt As TALMEBEX.Services.SystemAdministration.Datasets.SignaturePadDataset.SignaturePadPromptDataTable)
-        For Each entity As SignaturePadPrompt In SignaturePadPromptList
+        For Each entity As SignaturePadPrompt In If(SignaturePadPromptList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of SignaturePadPrompt))
             Dim row As TALMEBEX.Services.SystemAdministration.Datasets.SignaturePadDataset.SignaturePadPromptRow = tableSignaturePadPrompt.FindByID(entity.ID)
             If Not row Is Nothing Then
                 row.Delete()
@@ -101,7 +101,7 @@ Public Class SignaturePadConvertor
 
     Private Sub LoadSignaturePadPromptList(ByVal tableSignaturePadPrompt As TALMEBEX.Services.SystemAdministration.Datasets.SignaturePadDataset.SignaturePadPromptDataTable)
 
-        For Each obj As SignaturePadPrompt In _entity.SignaturePadPromptList
+        For Each obj As SignaturePadPrompt In If(_entity.SignaturePadPromptList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of SignaturePadPrompt))
             ' The first true flag wins, so a prompt that is both new and changed takes the new
             ' branch. A new prompt whose ID already has a row updates that row. A changed prompt
             ' with no row is not added.

@@ -182,7 +182,7 @@ Public Class SurveyConvertor
     ''' under a deleted parent.
     ''' </summary>
     Private Sub DeletetableSurveyRow(ByVal SurveyList As ServiceList(Of Survey), ByVal tableSurvey As TALMEBEX.Services.SystemAdministration.Datasets.SurveyDataset.SurveyDataTable)
-        For Each obj As Survey In SurveyList
+        For Each obj As Survey In If(SurveyList, New ServiceList(Of Survey))
             Dim rowSurvey As TALMEBEX.Services.SystemAdministration.Datasets.SurveyDataset.SurveyRow = tableSurvey.FindByID(obj.ID)
             If rowSurvey Is Nothing = False Then
                 DeletetableQuestionRow(rowSurvey.GetQuestionRows())
@@ -208,7 +208,7 @@ Public Class SurveyConvertor
     ''' deleted surveys are handled only after all current surveys.
     ''' </summary>
     Private Sub LoadSurveyList(ByVal tableSurvey As TALMEBEX.Services.SystemAdministration.Datasets.SurveyDataset.SurveyDataTable)
-        For Each objSurvey As Survey In _entity.SurveyList
+        For Each objSurvey As Survey In If(_entity.SurveyList, New ServiceList(Of Survey))
             'Load collection into row
             Select Case True
                 Case objSurvey.isNew
@@ -332,7 +332,7 @@ Public Class SurveyConvertor
     ''' question row.
     ''' </summary>
     Private Sub DeletetableQuestionRow(ByVal QuestionList As ServiceList(Of Question), ByVal tableQuestion As TALMEBEX.Services.SystemAdministration.Datasets.SurveyDataset.QuestionDataTable)
-        For Each obj As Question In QuestionList
+        For Each obj As Question In If(QuestionList, New ServiceList(Of Question))
             Dim rowQuestion As TALMEBEX.Services.SystemAdministration.Datasets.SurveyDataset.QuestionRow = tableQuestion.FindByID(obj.ID)
             If rowQuestion Is Nothing = False Then
                 DeletetableAnswerRow(rowQuestion.GetAnswerRows())
@@ -353,7 +353,7 @@ Public Class SurveyConvertor
     ''' finally the question deleted list.
     ''' </summary>
     Private Sub LoadQuestionList(ByVal QuestionList As ServiceList(Of Question), ByVal QuestionDeletedList As ServiceList(Of Question), ByVal tableQuestion As TALMEBEX.Services.SystemAdministration.Datasets.SurveyDataset.QuestionDataTable)
-        For Each objQuestion As Question In QuestionList
+        For Each objQuestion As Question In If(QuestionList, New ServiceList(Of Question))
             'Load collection into row
             Select Case True
                 Case objQuestion.isNew
@@ -457,7 +457,7 @@ Public Class SurveyConvertor
     ''' Answers have no children, so their rows are deleted directly.
     ''' </summary>
     Private Sub DeletetableAnswerRow(ByVal AnswerList As ServiceList(Of Answer), ByVal tableAnswer As TALMEBEX.Services.SystemAdministration.Datasets.SurveyDataset.AnswerDataTable)
-        For Each obj As Answer In AnswerList
+        For Each obj As Answer In If(AnswerList, New ServiceList(Of Answer))
             Dim rowAnswer As TALMEBEX.Services.SystemAdministration.Datasets.SurveyDataset.AnswerRow = tableAnswer.FindByID(obj.ID)
             If rowAnswer Is Nothing = False Then
                 rowAnswer.Delete()
@@ -476,7 +476,7 @@ Public Class SurveyConvertor
     ''' deleted list is handled after all current answers.
     ''' </summary>
     Private Sub LoadAnswerList(ByVal AnswerList As ServiceList(Of Answer), ByVal AnswerDeletedList As ServiceList(Of Answer), ByVal tableAnswer As TALMEBEX.Services.SystemAdministration.Datasets.SurveyDataset.AnswerDataTable)
-        For Each objAnswer As Answer In AnswerList
+        For Each objAnswer As Answer In If(AnswerList, New ServiceList(Of Answer))
             'Load collection into row
             Select Case True
                 Case objAnswer.isNew

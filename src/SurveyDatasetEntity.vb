@@ -17,8 +17,8 @@ Imports TALMEBEX.Services.Base.Security
     Private _ServiceMessages As New ServiceList(Of String)
     ''' <summary>
     ''' The lists start empty. DataContractSerializer does not run field initializers, so after
-    ''' deserialization a list missing from the message is Nothing. LoadSurveyList iterates both
-    ''' lists without a check.
+    ''' deserialization a list missing from the message is Nothing. LoadSurveyList treats a Nothing
+    ''' list as empty.
     ''' </summary>
     Private _SurveyList As New ServiceList(Of Survey)
     Private _SurveyDeletedList As New ServiceList(Of Survey)

@@ -170,7 +170,7 @@ Public Class VendorPGFactorConvertor
                                               tableVendorPGFactors As VendorPeerGroupDataset.VendorPGFactorsDataTable)
 
         Dim o As VendorPGFactors
-        For Each o In VendorPGFactorsList
+        For Each o In If(VendorPGFactorsList, New ServiceList(Of VendorPGFactors))
             Dim r As VendorPeerGroupDataset.VendorPGFactorsRow = tableVendorPGFactors.FindByID(o.ID)
             If r IsNot Nothing Then
                 r.Delete()
@@ -190,7 +190,7 @@ Public Class VendorPGFactorConvertor
     Private Sub LoadVendorPGFactorsList(tableVendorPGFactors As VendorPeerGroupDataset.VendorPGFactorsDataTable)
 
         Dim obj As VendorPGFactors
-        For Each obj In Me.Entity.VendorPGFactorsList
+        For Each obj In If(Me.Entity.VendorPGFactorsList, New ServiceList(Of VendorPGFactors))
             ' Select Case True takes the first true case. An object flagged both new and
             ' changed is handled as new, and objects with neither flag leave the table
             ' untouched.

@@ -224,7 +224,7 @@ Public Class WaitListConvertor
     ''' <remarks></remarks>
     Private Sub DeletetableWaitListCriteriaRow(ByVal WaitListCriteriaList As ServiceList(Of WaitListCriteria), ByVal tableWaitListCriteria As WaitlistDataset.WaitListCriteriaDataTable)
         ' Rows are matched by ID only. An ID that is not in the table is skipped without error.
-        For Each obj As WaitListCriteria In WaitListCriteriaList
+        For Each obj As WaitListCriteria In If(WaitListCriteriaList, New ServiceList(Of WaitListCriteria))
             Dim row As WaitlistDataset.WaitListCriteriaRow = tableWaitListCriteria.FindByID( _
                 obj.ID)
             If row IsNot Nothing Then
@@ -253,7 +253,7 @@ Public Class WaitListConvertor
     ''' <remarks></remarks>
     Private Sub LoadWaitListCriteriaList(ByVal tableWaitListCriteria As WaitlistDataset.WaitListCriteriaDataTable)
         ' Only new or changed objects touch the table. Unchanged ones are left as loaded.
-        For Each obj As WaitListCriteria In _entity.WaitListCriteriaList
+        For Each obj As WaitListCriteria In If(_entity.WaitListCriteriaList, New ServiceList(Of WaitListCriteria))
 
             ' The first true case wins, so an object flagged both new and changed takes the isNew
             ' branch.

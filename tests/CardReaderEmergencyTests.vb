@@ -54,7 +54,8 @@ Public Class CardReaderEmergencyTests
         entity.CardReaderTextList.Add(New CardReaderText With {.isChanged = True, .ID = changedID, .OutputLanguageCd = "EN", .Type = "Welcome", .LineThreeText = "Three", .InsertDt = Day, .ModifyDt = Day})
         entity.CardReaderTextDeletedList.Add(New CardReaderText With {.ID = deletedID})
 
-        Call New CardReaderTextConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New CardReaderTextConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New CardReaderTextConvertor().LoadCollectionIntoDataset(ds, Received(New CardReaderTextDatasetEntity()))
 
         Dim addedRow = ds.CardReaderText.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
@@ -100,7 +101,8 @@ Public Class CardReaderEmergencyTests
         entity.BloodRiskValueList.Add(New BloodRiskValue With {.isChanged = True, .ID = changedID, .BloodCd = "HGB", .AltitudeCd = "A3", .SmokingCd = "", .FirstTrimesterLevelNr = 9.5D, .InsertDt = Day})
         entity.BloodRiskValueDeletedList.Add(New BloodRiskValue With {.ID = deletedID})
 
-        Call New BloodRiskValueConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New BloodRiskValueConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New BloodRiskValueConvertor().LoadCollectionIntoDataset(ds, Received(New BloodWorkRiskValueDataSetEntity()))
 
         Dim addedRow = ds.BloodRiskValue.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
@@ -219,10 +221,13 @@ Public Class CardReaderEmergencyTests
         changed.MFIGroupingList.Add(New MFIGrouping With {.isChanged = True, .ID = changedGrouping, .FI_ID = changedID, .MRx_ID = mrx, .SequenceNR = 9, .InsertDt = Day})
         changed.MFIGroupingDeletedList.Add(New MFIGrouping With {.ID = droppedGrouping})
         entity.FIList.Add(added)
+        ' Listed again without flags; Received leaves its empty child lists out of the message.
+        entity.FIList.Add(New FI With {.ID = added.ID})
         entity.FIList.Add(changed)
         entity.FIDeletedList.Add(New FI With {.ID = deletedID})
 
-        Call New EmergencyPrepConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New EmergencyPrepConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New EmergencyPrepConvertor().LoadCollectionIntoDataset(ds, Received(New EmergencyPrepDataSetEntity()))
 
         Dim addedRow = ds.FI.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)

@@ -92,9 +92,12 @@ Public Class FarmersMarketTests
         changed.FMAgencyGrowingSeasonHeaderList.Add(header)
         Dim entity As New FMGrowingSeasonDatasetEntity()
         entity.FMGrowingSeasonList.AddRange({added, changed})
+        ' Listed again without flags; Received leaves its empty child lists out of the message.
+        entity.FMGrowingSeasonList.Add(New FMGrowingSeason With {.ID = added.ID})
         entity.FMGrowingSeasonDeletedList.Add(New FMGrowingSeason With {.ID = deletedID})
 
-        Call New FMGrowingSeasonDatasetConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New FMGrowingSeasonDatasetConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New FMGrowingSeasonDatasetConvertor().LoadCollectionIntoDataset(ds, Received(New FMGrowingSeasonDatasetEntity()))
 
         Dim addedRow = ds.FMGrowingSeason.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
@@ -228,7 +231,8 @@ Public Class FarmersMarketTests
         entity.VendorPGFactorsList.Add(New VendorPGFactors With {.isChanged = True, .ID = changedID, .RecordedDt = Day.AddDays(1), .StructureCd = "", .SqFootage = 900, .GeographicCd = "R"})
         entity.VendorPGFactorsDeletedList.Add(New VendorPGFactors With {.ID = deletedID})
 
-        Call New VendorPGFactorConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New VendorPGFactorConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New VendorPGFactorConvertor().LoadCollectionIntoDataset(ds, Received(New VendorPeerGroupDatasetEntity()))
 
         Dim addedRow = ds.VendorPGFactors.FindByID(entity.VendorPGFactorsList(0).ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)

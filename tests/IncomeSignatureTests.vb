@@ -30,7 +30,8 @@ Public Class IncomeSignatureTests
         entity.IncomeGuidelineList.Add(added)
         entity.IncomeGuidelineList.Add(g1)
         entity.IncomeGuidelineDeletedList.Add(loaded(1))
-        convertor.LoadCollectionIntoDataset(ds, entity)
+        convertor.LoadCollectionIntoDataset(ds, Received(entity))
+        convertor.LoadCollectionIntoDataset(ds, Received(New IncomeGuidelinesDatasetEntity()))
 
         Dim addedRow = ds.IncomeGuideline.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
@@ -67,7 +68,8 @@ Public Class IncomeSignatureTests
         entity.IncomeGuidelineROList.Add(added)
         entity.IncomeGuidelineROList.Add(g1)
         entity.IncomeGuidelineRODeletedList.Add(loaded(1))
-        convertor.LoadCollectionIntoDataset(ds, entity)
+        convertor.LoadCollectionIntoDataset(ds, Received(entity))
+        convertor.LoadCollectionIntoDataset(ds, Received(New IncomeGuidelinesReadOnlyDatasetEntity()))
 
         Dim addedRow = ds.IncomeGuidelineRO.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
@@ -100,7 +102,8 @@ Public Class IncomeSignatureTests
         entity.InterviewStarterList.Add(added)
         entity.InterviewStarterList.Add(loaded(0))
         entity.InterviewStarterDeletedList.Add(loaded(1))
-        convertor.LoadCollectionIntoDataset(ds, entity)
+        convertor.LoadCollectionIntoDataset(ds, Received(entity))
+        convertor.LoadCollectionIntoDataset(ds, Received(New InterviewStartersDatasetEntity()))
 
         Dim addedRow = ds.InterviewStarter.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
@@ -138,7 +141,8 @@ Public Class IncomeSignatureTests
         entity.SignaturePadPromptList.Add(added)
         entity.SignaturePadPromptList.Add(loaded(0))
         entity.SignaturePadPromptDeletedList.Add(loaded(1))
-        convertor.LoadCollectionIntoDataset(ds, entity)
+        convertor.LoadCollectionIntoDataset(ds, Received(entity))
+        convertor.LoadCollectionIntoDataset(ds, Received(New SignaturePadDatasetEntity()))
 
         Dim addedRow = ds.SignaturePadPrompt.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)

@@ -30,7 +30,8 @@ Public Class NutritionEducationTests
         entity.NutritionEducationTopicList.RemoveAt(1)
         Dim added As New NutritionEducationTopic With {.isNew = True, .ID = Guid.NewGuid(), .Name = "Fiber", .PregnantIn = True, .DisplaySeqNr = 3, .Status = "A"}
         entity.NutritionEducationTopicList.Add(added)
-        convertor.LoadCollectionIntoDataset(ds, entity)
+        convertor.LoadCollectionIntoDataset(ds, Received(entity))
+        convertor.LoadCollectionIntoDataset(ds, Received(New NutritionEdTopicsDatasetEntity()))
 
         Assert.Equal(DataRowState.Modified, changedRow.RowState)
         Assert.Equal("Iron rich", changedRow.Name)
@@ -82,8 +83,13 @@ Public Class NutritionEducationTests
         Dim addedSub As New NutritionEducationSubTopic With {.isNew = True, .ID = Guid.NewGuid(), .NETop_ID = added.ID, .Name = "Grains", .Status = "A"}
         addedSub.NutritionEducationCounselingPointList.Add(New NutritionEducationCounselingPoint With {.isNew = True, .ID = Guid.NewGuid(), .NESubTop_ID = addedSub.ID, .Name = "Whole", .Status = "A"})
         added.NutritionEducationSubTopicList.Add(addedSub)
+        ' Listed again without flags; Received leaves its empty child lists out of the message.
+        added.NutritionEducationSubTopicList.Add(New NutritionEducationSubTopic With {.ID = addedSub.ID})
         entity.SubTopicNutritionEducationTopicList.Add(added)
-        convertor.LoadCollectionIntoDataset(ds, entity)
+        ' Listed again without flags; Received leaves its empty child lists out of the message.
+        entity.SubTopicNutritionEducationTopicList.Add(New SubTopicNutritionEducationTopic With {.ID = added.ID})
+        convertor.LoadCollectionIntoDataset(ds, Received(entity))
+        convertor.LoadCollectionIntoDataset(ds, Received(New NutritionEducationSubTopicDatasetEntity()))
 
         Assert.Equal({DataRowState.Modified, DataRowState.Deleted, DataRowState.Unchanged, DataRowState.Deleted, DataRowState.Modified, DataRowState.Deleted, DataRowState.Deleted},
                      {t1, t2, s1, s2, c1, c2, c3}.Select(Function(id) rows(id).RowState))
@@ -120,7 +126,8 @@ Public Class NutritionEducationTests
         entity.NutritionEdClassList.RemoveAt(1)
         Dim added As New NutritionEdClass With {.isNew = True, .ID = Guid.NewGuid(), .LA_ID = la, .Name = "New", .DisplaySeqNr = 3, .Status = "A"}
         entity.NutritionEdClassList.Add(added)
-        convertor.LoadCollectionIntoDataset(ds, entity)
+        convertor.LoadCollectionIntoDataset(ds, Received(entity))
+        convertor.LoadCollectionIntoDataset(ds, Received(New NutritionEducationTitlesDatasetEntity()))
 
         Assert.Equal(DataRowState.Modified, changedRow.RowState)
         Assert.Equal("Basics 2", changedRow.Name)
@@ -209,7 +216,8 @@ Public Class NutritionEducationTests
         entity.NETopicPamphletList.Add(added)
         Dim addedTopic As New NETopicNutritionEducationTopic With {.isNew = True, .ID = Guid.NewGuid(), .Name = "Fiber", .Status = "A", .DisplaySeqNr = 3}
         entity.NETopicNutritionEducationTopicList.Add(addedTopic)
-        convertor.LoadCollectionIntoDataset(ds, entity)
+        convertor.LoadCollectionIntoDataset(ds, Received(entity))
+        convertor.LoadCollectionIntoDataset(ds, Received(New NETopicPamphletsDatasetEntity()))
 
         Assert.Equal({DataRowState.Deleted, DataRowState.Modified, DataRowState.Modified, DataRowState.Deleted}, {p1, p2, t1, t2}.Select(Function(id) rows(id).RowState))
         Dim changedRow = ds.NETopicPamphlet.FindByID(p2)

@@ -60,7 +60,8 @@ Public Class OrganizationClinicTests
         entity.OrganizationList.Add(changed)
         entity.OrganizationDeletedList.Add(New Organization With {.ID = deletedID})
 
-        Call New OrganizationConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New OrganizationConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New OrganizationConvertor().LoadCollectionIntoDataset(ds, Received(New OrganizationDatasetEntity()))
 
         Dim addedRow = ds.Organization.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
@@ -112,7 +113,8 @@ Public Class OrganizationClinicTests
         entity.ClinicEducatorList.Add(New ClinicEducator With {.isChanged = True, .ID = changedID, .Cln_ID = clinic, .Name = "Bea", .Status = "I", .InsertDt = Day})
         entity.ClinicEducatorDeletedList.Add(New ClinicEducator With {.ID = deletedID})
 
-        Call New ClinicEducatorConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New ClinicEducatorConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New ClinicEducatorConvertor().LoadCollectionIntoDataset(ds, Received(New ClinicEducatorDatasetEntity()))
 
         Dim addedRow = ds.ClinicEducator.FindByID(entity.ClinicEducatorList(0).ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
@@ -181,7 +183,8 @@ Public Class OrganizationClinicTests
         entity.ForwardFacingIDList.Add(New ForwardFacingID With {.isChanged = True, .ID = ids(4), .Name = "F2", .LastID = 6, .CurrentLimit = 16, .CacheReserveNr = 2, .LaptopReserveNr = 3, .InsertDt = Day})
         entity.ForwardFacingIDDeletedList.Add(New ForwardFacingID With {.ID = ids(5)})
 
-        Call New ClinicRosterDatasetConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New ClinicRosterDatasetConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New ClinicRosterDatasetConvertor().LoadCollectionIntoDataset(ds, Received(New ClinicRosterDatasetEntity()))
 
         Dim newFamily = ds.ClinicRosterFamily.FindByID(entity.ClinicRosterFamilyList(0).ID)
         Assert.True(newFamily.RowState = DataRowState.Added AndAlso newFamily.IsFFFamilyIDNull() AndAlso newFamily.InsertDt > Day)
@@ -216,7 +219,8 @@ Public Class OrganizationClinicTests
         entity.ClinicStaffingList.Add(New ClinicStaffing With {.isChanged = True, .ID = changedID, .Cln_ID = clinic, .StaffTypeCd = "RD", .FTE = 0.5D, .Explanation = "Half", .InsertDt = Day})
         entity.ClinicStaffingDeletedList.Add(New ClinicStaffing With {.ID = deletedID})
 
-        Call New ClinicStaffingProfileConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New ClinicStaffingProfileConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New ClinicStaffingProfileConvertor().LoadCollectionIntoDataset(ds, Received(New ClinicStaffingProfileDatasetEntity()))
 
         Dim addedRow = ds.ClinicStaffing.FindByID(entity.ClinicStaffingList(0).ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)

@@ -56,10 +56,13 @@ Public Class RiskProgramTests
         changed.ParticipantRiskCodePriorityDeletedList.Add(New ParticipantRiskCodePriority With {.ID = deletedPri})
         Dim entity As New RiskDatasetEntity()
         entity.ParticipantRiskCodeList.Add(added)
+        ' Listed again without flags; Received leaves its empty child lists out of the message.
+        entity.ParticipantRiskCodeList.Add(New ParticipantRiskCode With {.ID = added.ID})
         entity.ParticipantRiskCodeList.Add(changed)
         entity.ParticipantRiskCodeDeletedList.Add(New ParticipantRiskCode With {.ID = deletedID})
 
-        Call New RiskConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New RiskConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New RiskConvertor().LoadCollectionIntoDataset(ds, Received(New RiskDatasetEntity()))
 
         Dim addedRow = ds.ParticipantRiskCode.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
@@ -160,10 +163,13 @@ Public Class RiskProgramTests
         changed.BFPeerCounselorDetailDeletedList.Add(New BFPeerCounselorDetail With {.ID = deletedDetail})
         Dim entity As New BFPCSetupDatasetEntity()
         entity.BFPeerCounselorList.Add(added)
+        ' Listed again without flags; Received leaves its empty child lists out of the message.
+        entity.BFPeerCounselorList.Add(New BFPeerCounselor With {.ID = added.ID})
         entity.BFPeerCounselorList.Add(changed)
         entity.BFPeerCounselorDeletedList.Add(New BFPeerCounselor With {.ID = deletedID})
 
-        Call New BFPCSetupConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New BFPCSetupConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New BFPCSetupConvertor().LoadCollectionIntoDataset(ds, Received(New BFPCSetupDatasetEntity()))
 
         Dim addedRow = ds.BFPeerCounselor.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
@@ -231,7 +237,8 @@ Public Class RiskProgramTests
                                         .InsertDt = Day, .RecordedDt = Offset, .EffectiveDt = Offset, .EndDt = Offset.AddDays(3)})
         entity.WaitListCriteriaDeletedList.Add(New WaitListCriteria With {.ID = deletedID})
 
-        Call New WaitListConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New WaitListConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New WaitListConvertor().LoadCollectionIntoDataset(ds, Received(New WaitlistDatasetEntity()))
 
         Dim addedRow = ds.WaitListCriteria.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
@@ -282,7 +289,8 @@ Public Class RiskProgramTests
         entity.ProgramTypeList.Add(New ProgramType With {.isChanged = True, .ID = changedID, .Name = "WIC 2", .DisplaySeqNr = 4, .Status = "I", .InsertDt = Day})
         entity.ProgramTypeDeletedList.Add(New ProgramType With {.ID = deletedID})
 
-        Call New ProgramParticipationConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New ProgramParticipationConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New ProgramParticipationConvertor().LoadCollectionIntoDataset(ds, Received(New ProgramParticipationDatasetEntity()))
 
         Dim addedRow = ds.ProgramType.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)

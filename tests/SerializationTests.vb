@@ -33,3 +33,21 @@ Public Class SerializationTests
     End Sub
 
 End Class
+
+''' <summary>
+''' Sends an entity through DataContractSerializer as a client that leaves its empty lists out of
+''' the message, so those lists arrive as Nothing.
+''' </summary>
+Public Module Messages
+
+    Public Function Received(Of T)(entity As T) As T
+        Dim serializer As New DataContractSerializer(GetType(T))
+        Dim stream As New MemoryStream()
+        serializer.WriteObject(stream, entity)
+        stream.Position = 0
+        Dim message = XDocument.Load(stream)
+        message.Descendants().Where(Function(e) e.Name.LocalName.EndsWith("List") AndAlso Not e.HasElements).Remove()
+        Return CType(serializer.ReadObject(message.CreateReader()), T)
+    End Function
+
+End Module

@@ -60,11 +60,14 @@ Public Class SurveyConvertorTests
         Dim question As New Question With {.isNew = True, .ID = Guid.NewGuid(), .Sur_ID = added.ID, .QuestionNr = 1, .Description = "Why?", .Status = "A"}
         question.AnswerList.Add(New Answer With {.isNew = True, .ID = Guid.NewGuid(), .Qst_ID = question.ID, .AnswerNr = 1, .AnswerDc = "", .Status = "A"})
         added.QuestionList.Add(question)
+        ' Listed again without flags; Received leaves its empty child lists out of the message.
+        added.QuestionList.Add(New Question With {.ID = question.ID})
         entity.SurveyList.Add(added)
         entity.SurveyList.Add(New Survey With {.isChanged = True, .ID = changedID, .TitleDc = "New title", .Status = "I", .InsertDt = Day, .LA_ID = Guid.Empty})
         entity.SurveyDeletedList.Add(New Survey With {.ID = deletedID})
 
-        Call New SurveyConvertor().LoadCollectionIntoDataset(ds, entity)
+        Call New SurveyConvertor().LoadCollectionIntoDataset(ds, Received(entity))
+        Call New SurveyConvertor().LoadCollectionIntoDataset(ds, Received(New SurveyDatasetEntity()))
 
         Dim addedRow = ds.Survey.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
