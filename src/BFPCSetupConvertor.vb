@@ -260,9 +260,9 @@ Public Class BFPCSetupConvertor
     ''' Same parent-and-details deletion, for rows already in hand.
     ''' </summary>
     Private Sub DeletetableBFPeerCounselorRow(ByVal rows As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorRow())
-        For Each BFPeerCounselor As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorRow In rows
-            DeletetableBFPeerCounselorDetailRow(BFPeerCounselor.GetBFPeerCounselorDetailRows())
-            BFPeerCounselor.Delete()
+        For Each row As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorRow In rows
+            DeletetableBFPeerCounselorDetailRow(row.GetBFPeerCounselorDetailRows())
+            row.Delete()
 
         Next
     End Sub
@@ -307,9 +307,9 @@ Public Class BFPCSetupConvertor
             ' The row is looked up again after the switch, so details are written for any
             ' object whose row exists, including unflagged ones. An object with no row gets no
             ' detail processing.
-            Dim row1 As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorRow
-            row1 = tableBFPeerCounselor.FindByID(obj.ID)
-            If Not row1 Is Nothing Then
+            Dim rowBFPeerCounselor As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorRow
+            rowBFPeerCounselor = tableBFPeerCounselor.FindByID(obj.ID)
+            If Not rowBFPeerCounselor Is Nothing Then
                 Dim tableBFPeerCounselorDetail As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorDetailDataTable
                 ' The table must belong to a BFPCSetupDataset. The detail table is taken from
                 ' that same dataset instance.
@@ -326,23 +326,23 @@ Public Class BFPCSetupConvertor
     ''' value, and the reverse mapping writes null back.
     ''' </summary>
     Private Sub LoadBFPeerCounselorDetail(ByVal rows As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorDetailRow(), ByVal BFPeerCounselorDetailList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of BFPeerCounselorDetail))
-        For Each BFPeerCounselorDetail As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorDetailRow In rows
+        For Each rowBFPeerCounselorDetail As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorDetailRow In rows
             Dim obj As New BFPeerCounselorDetail
-            obj.ID = BFPeerCounselorDetail.ID
-            obj.BFPeerCounselor_ID = BFPeerCounselorDetail.BFPeerCounselor_ID
-            obj.InsertStfpID = BFPeerCounselorDetail.InsertStfpID
-            obj.InsertDt = BFPeerCounselorDetail.InsertDt
-            obj.ModifyStfpID = BFPeerCounselorDetail.ModifyStfpID
-            obj.ModifyDt = BFPeerCounselorDetail.ModifyDt
-            If BFPeerCounselorDetail.IsEffectiveDtNull Then
+            obj.ID = rowBFPeerCounselorDetail.ID
+            obj.BFPeerCounselor_ID = rowBFPeerCounselorDetail.BFPeerCounselor_ID
+            obj.InsertStfpID = rowBFPeerCounselorDetail.InsertStfpID
+            obj.InsertDt = rowBFPeerCounselorDetail.InsertDt
+            obj.ModifyStfpID = rowBFPeerCounselorDetail.ModifyStfpID
+            obj.ModifyDt = rowBFPeerCounselorDetail.ModifyDt
+            If rowBFPeerCounselorDetail.IsEffectiveDtNull Then
                 obj.EffectiveDt = Nothing
             Else
-                obj.EffectiveDt = BFPeerCounselorDetail.EffectiveDt
+                obj.EffectiveDt = rowBFPeerCounselorDetail.EffectiveDt
             End If
-            If BFPeerCounselorDetail.IsDeactivationDtNull Then
+            If rowBFPeerCounselorDetail.IsDeactivationDtNull Then
                 obj.DeactivationDt = Nothing
             Else
-                obj.DeactivationDt = BFPeerCounselorDetail.DeactivationDt
+                obj.DeactivationDt = rowBFPeerCounselorDetail.DeactivationDt
             End If
             BFPeerCounselorDetailList.Add(obj)
         Next
@@ -396,8 +396,8 @@ Public Class BFPCSetupConvertor
     End Sub
 
     Private Sub DeletetableBFPeerCounselorDetailRow(ByVal rows As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorDetailRow())
-        For Each BFPeerCounselorDetail As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorDetailRow In rows
-            BFPeerCounselorDetail.Delete()
+        For Each row As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.BFPeerCounselorDetailRow In rows
+            row.Delete()
         Next
     End Sub
 
@@ -442,15 +442,15 @@ Public Class BFPCSetupConvertor
     ''' Copies the participant counts for one counselor. A null member column becomes Nothing.
     ''' </summary>
     Private Sub LoadParticipantCount(ByVal rows As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.ParticipantCountRow(), ByVal ParticipantCountList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ParticipantCount))
-        For Each uiParticipantCount As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.ParticipantCountRow In rows
-            Dim occParticipantCount As New ParticipantCount
-            occParticipantCount.BFPC_ID = uiParticipantCount.BFPC_ID
-            If uiParticipantCount.IsParticipantCountMemberNull Then
-                occParticipantCount.ParticipantCountMember = Nothing
+        For Each rowParticipantCount As TALMEBEX.Services.SystemAdministration.Datasets.BFPCSetupDataset.ParticipantCountRow In rows
+            Dim objParticipantCount As New ParticipantCount
+            objParticipantCount.BFPC_ID = rowParticipantCount.BFPC_ID
+            If rowParticipantCount.IsParticipantCountMemberNull Then
+                objParticipantCount.ParticipantCountMember = Nothing
             Else
-                occParticipantCount.ParticipantCountMember = uiParticipantCount.ParticipantCountMember
+                objParticipantCount.ParticipantCountMember = rowParticipantCount.ParticipantCountMember
             End If
-            ParticipantCountList.Add(occParticipantCount)
+            ParticipantCountList.Add(objParticipantCount)
         Next
     End Sub
 

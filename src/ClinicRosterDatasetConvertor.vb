@@ -27,12 +27,12 @@ Public Class ClinicRosterDatasetConvertor
 
     _entity = New ClinicRosterDatasetEntity
 
-    Dim t1 As ClinicRosterDataset.ClinicRosterFamilyDataTable = thisDataset.ClinicRosterFamily
-    LoadClinicRosterFamily(t1)
-    Dim t2 As ClinicRosterDataset.ClinicRosterMemberDataTable = thisDataset.ClinicRosterMember
-    LoadClinicRosterMember(t2)
-    Dim t3 As ClinicRosterDataset.ForwardFacingIDDataTable = thisDataset.ForwardFacingID
-    LoadForwardFacingID(t3)
+    Dim tableClinicRosterFamily As ClinicRosterDataset.ClinicRosterFamilyDataTable = thisDataset.ClinicRosterFamily
+    LoadClinicRosterFamily(tableClinicRosterFamily)
+    Dim tableClinicRosterMember As ClinicRosterDataset.ClinicRosterMemberDataTable = thisDataset.ClinicRosterMember
+    LoadClinicRosterMember(tableClinicRosterMember)
+    Dim tableForwardFacingID As ClinicRosterDataset.ForwardFacingIDDataTable = thisDataset.ForwardFacingID
+    LoadForwardFacingID(tableForwardFacingID)
 
     Return _entity
 
@@ -47,12 +47,12 @@ Public Class ClinicRosterDatasetConvertor
 
     _entity = entity
 
-    Dim t1 As ClinicRosterDataset.ClinicRosterFamilyDataTable = thisDataset.ClinicRosterFamily
-    LoadClinicRosterFamilyList(t1)
-    Dim t2 As ClinicRosterDataset.ClinicRosterMemberDataTable = thisDataset.ClinicRosterMember
-    LoadClinicRosterMemberList(t2)
-    Dim t3 As ClinicRosterDataset.ForwardFacingIDDataTable = thisDataset.ForwardFacingID
-    LoadForwardFacingIDList(t3)
+    Dim tableClinicRosterFamily As ClinicRosterDataset.ClinicRosterFamilyDataTable = thisDataset.ClinicRosterFamily
+    LoadClinicRosterFamilyList(tableClinicRosterFamily)
+    Dim tableClinicRosterMember As ClinicRosterDataset.ClinicRosterMemberDataTable = thisDataset.ClinicRosterMember
+    LoadClinicRosterMemberList(tableClinicRosterMember)
+    Dim tableForwardFacingID As ClinicRosterDataset.ForwardFacingIDDataTable = thisDataset.ForwardFacingID
+    LoadForwardFacingIDList(tableForwardFacingID)
 
   End Sub
 

@@ -82,46 +82,46 @@ Public Class NutritionEducationTopicReadOnlyConvertor
 
     Private Sub LoadNutritionEducationPamphletReadOnly(ByVal rows() As NutritionEducationPamphletReadOnlyRow, ByVal NutritionEducationPamphletReadOnlyList As ServiceList(Of NutritionEducationPamphletReadOnly))
         For Each row As NutritionEducationPamphletReadOnlyRow In rows
-            Dim NutritionEducation As New NutritionEducationPamphletReadOnly()
-            NutritionEducation.ID = row.ID
-            NutritionEducation.NETop_ID = row.NETop_ID
+            Dim obj As New NutritionEducationPamphletReadOnly()
+            obj.ID = row.ID
+            obj.NETop_ID = row.NETop_ID
             ' A null LA_ID is read as Guid.Empty, the same as in
             ' NutritionEducationTopicPamphletsConvertor.
             If row.IsLA_IDNull Then
-                NutritionEducation.LA_ID = Guid.Empty
+                obj.LA_ID = Guid.Empty
             Else
-                NutritionEducation.LA_ID = row.LA_ID
+                obj.LA_ID = row.LA_ID
             End If
-            NutritionEducation.Name = row.Name
-            NutritionEducation.Status = row.Status
-            NutritionEducationPamphletReadOnlyList.Add(NutritionEducation)
+            obj.Name = row.Name
+            obj.Status = row.Status
+            NutritionEducationPamphletReadOnlyList.Add(obj)
         Next
     End Sub
 
     Private Sub LoadNutritionEducationSubTopicReadOnly(ByVal rows() As NutritionEducationSubTopicReadOnlyRow, ByVal NutritionEducationSubTopicReadOnlyList As ServiceList(Of NutritionEducationSubTopicReadOnly))
         For Each row As NutritionEducationSubTopicReadOnlyRow In rows
-            Dim NutritionEducationSubTopic As New NutritionEducationSubTopicReadOnly()
-            NutritionEducationSubTopic.ID = row.ID
-            NutritionEducationSubTopic.NETop_ID = row.NETop_ID
-            NutritionEducationSubTopic.Name = row.Name
-            NutritionEducationSubTopic.DisplaySeqNr = row.DisplaySeqNr
-            NutritionEducationSubTopic.Status = row.Status
+            Dim obj As New NutritionEducationSubTopicReadOnly()
+            obj.ID = row.ID
+            obj.NETop_ID = row.NETop_ID
+            obj.Name = row.Name
+            obj.DisplaySeqNr = row.DisplaySeqNr
+            obj.Status = row.Status
             ' Counseling points are nested one level deeper, under their subtopic, through
             ' that row's own relation.
-            LoadNutritionEducationCounselingPointReadOnly(row.GetNutritionEducationCounselingPointReadOnlyRows, NutritionEducationSubTopic.NutritionEducationCounselingPointReadOnlyList)
-            NutritionEducationSubTopicReadOnlyList.Add(NutritionEducationSubTopic)
+            LoadNutritionEducationCounselingPointReadOnly(row.GetNutritionEducationCounselingPointReadOnlyRows, obj.NutritionEducationCounselingPointReadOnlyList)
+            NutritionEducationSubTopicReadOnlyList.Add(obj)
         Next
     End Sub
 
     Private Sub LoadNutritionEducationCounselingPointReadOnly(ByVal rows() As NutritionEducationCounselingPointReadOnlyRow, ByVal NutritionEducationCounselingPointReadOnlyList As ServiceList(Of NutritionEducationCounselingPointReadOnly))
         For Each row As NutritionEducationCounselingPointReadOnlyRow In rows
-            Dim NutritionEducationCounselingPoint As New NutritionEducationCounselingPointReadOnly()
-            NutritionEducationCounselingPoint.ID = row.ID
-            NutritionEducationCounselingPoint.NESubTop_ID = row.NESubTop_ID
-            NutritionEducationCounselingPoint.Name = row.Name
-            NutritionEducationCounselingPoint.DisplaySeqNr = row.DisplaySeqNr
-            NutritionEducationCounselingPoint.Status = row.Status
-            NutritionEducationCounselingPointReadOnlyList.Add(NutritionEducationCounselingPoint)
+            Dim obj As New NutritionEducationCounselingPointReadOnly()
+            obj.ID = row.ID
+            obj.NESubTop_ID = row.NESubTop_ID
+            obj.Name = row.Name
+            obj.DisplaySeqNr = row.DisplaySeqNr
+            obj.Status = row.Status
+            NutritionEducationCounselingPointReadOnlyList.Add(obj)
         Next
     End Sub
     ''' <summary>

@@ -385,92 +385,92 @@ Public Class OrganizationConvertor
     ''' </summary>
     Private Sub LoadOrganization(tableOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationDataTable)
         For Each row As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationRow In tableOrganization.Rows
-            Dim rowOrganization As New Organization()
-            rowOrganization.ID = row.ID
-            rowOrganization.Name = row.Name
-            rowOrganization.OrganizationTypeCd = row.OrganizationTypeCd
+            Dim objOrganization As New Organization()
+            objOrganization.ID = row.ID
+            objOrganization.Name = row.Name
+            objOrganization.OrganizationTypeCd = row.OrganizationTypeCd
             If (row.IsBusinessAreaCodeNull()) Then
-                rowOrganization.BusinessAreaCode = Nothing
+                objOrganization.BusinessAreaCode = Nothing
             Else
-                rowOrganization.BusinessAreaCode = row.BusinessAreaCode
+                objOrganization.BusinessAreaCode = row.BusinessAreaCode
             End If
             If (row.IsBusinessPhoneNrNull()) Then
-                rowOrganization.BusinessPhoneNr = Nothing
+                objOrganization.BusinessPhoneNr = Nothing
             Else
-                rowOrganization.BusinessPhoneNr = row.BusinessPhoneNr
+                objOrganization.BusinessPhoneNr = row.BusinessPhoneNr
             End If
             If (row.IsBusinessPhoneExtNull()) Then
-                rowOrganization.BusinessPhoneExt = Nothing
+                objOrganization.BusinessPhoneExt = Nothing
             Else
-                rowOrganization.BusinessPhoneExt = row.BusinessPhoneExt
+                objOrganization.BusinessPhoneExt = row.BusinessPhoneExt
             End If
             If (row.IsFaxAreaCodeNull()) Then
-                rowOrganization.FaxAreaCode = Nothing
+                objOrganization.FaxAreaCode = Nothing
             Else
-                rowOrganization.FaxAreaCode = row.FaxAreaCode
+                objOrganization.FaxAreaCode = row.FaxAreaCode
             End If
             If (row.IsFaxPhoneNumberNull()) Then
-                rowOrganization.FaxPhoneNumber = Nothing
+                objOrganization.FaxPhoneNumber = Nothing
             Else
-                rowOrganization.FaxPhoneNumber = row.FaxPhoneNumber
+                objOrganization.FaxPhoneNumber = row.FaxPhoneNumber
             End If
             If (row.IsEmailAddressNull()) Then
-                rowOrganization.EmailAddress = Nothing
+                objOrganization.EmailAddress = Nothing
             Else
-                rowOrganization.EmailAddress = row.EmailAddress
+                objOrganization.EmailAddress = row.EmailAddress
             End If
             ' Unlike the other optional columns, a null WICUseCd arrives as an empty string.
             ' The write path turns an empty string back into null, so the column stays null
             ' across a round trip.
             If (row.IsWICUseCdNull()) Then
-                rowOrganization.WICUseCd = String.Empty
+                objOrganization.WICUseCd = String.Empty
             Else
-                rowOrganization.WICUseCd = row.WICUseCd
+                objOrganization.WICUseCd = row.WICUseCd
             End If
             If (row.IsAttentionNmNull()) Then
-                rowOrganization.AttentionNm = Nothing
+                objOrganization.AttentionNm = Nothing
             Else
-                rowOrganization.AttentionNm = row.AttentionNm
+                objOrganization.AttentionNm = row.AttentionNm
             End If
             If (row.IsStreetAddrLine1Null()) Then
-                rowOrganization.StreetAddrLine1 = Nothing
+                objOrganization.StreetAddrLine1 = Nothing
             Else
-                rowOrganization.StreetAddrLine1 = row.StreetAddrLine1
+                objOrganization.StreetAddrLine1 = row.StreetAddrLine1
             End If
             If (row.IsStreetAddrLine2Null()) Then
-                rowOrganization.StreetAddrLine2 = Nothing
+                objOrganization.StreetAddrLine2 = Nothing
             Else
-                rowOrganization.StreetAddrLine2 = row.StreetAddrLine2
+                objOrganization.StreetAddrLine2 = row.StreetAddrLine2
             End If
             If (row.IsPOBoxNull()) Then
-                rowOrganization.POBox = Nothing
+                objOrganization.POBox = Nothing
             Else
-                rowOrganization.POBox = row.POBox
+                objOrganization.POBox = row.POBox
             End If
             If (row.IsSuiteNull()) Then
-                rowOrganization.Suite = Nothing
+                objOrganization.Suite = Nothing
             Else
-                rowOrganization.Suite = row.Suite
+                objOrganization.Suite = row.Suite
             End If
-            rowOrganization.City = row.City
-            rowOrganization.State = row.State
-            rowOrganization.ZipCode = row.ZipCode
+            objOrganization.City = row.City
+            objOrganization.State = row.State
+            objOrganization.ZipCode = row.ZipCode
             If (row.IsZipPlus4Null()) Then
-                rowOrganization.ZipPlus4 = Nothing
+                objOrganization.ZipPlus4 = Nothing
             Else
-                rowOrganization.ZipPlus4 = row.ZipPlus4
+                objOrganization.ZipPlus4 = row.ZipPlus4
             End If
-            rowOrganization.CountyNm = row.CountyNm
-            rowOrganization.Status = row.Status
-            rowOrganization.InsertStfpID = row.InsertStfpID
-            rowOrganization.InsertDt = row.InsertDt
-            rowOrganization.ModifyStfpID = row.ModifyStfpID
-            rowOrganization.ModifyDt = row.ModifyDt
+            objOrganization.CountyNm = row.CountyNm
+            objOrganization.Status = row.Status
+            objOrganization.InsertStfpID = row.InsertStfpID
+            objOrganization.InsertDt = row.InsertDt
+            objOrganization.ModifyStfpID = row.ModifyStfpID
+            objOrganization.ModifyDt = row.ModifyDt
 
             ' Only the link rows related to this organization row are read.
-            LoadClinicOrganization(row.GetClinicOrganizationRows, rowOrganization.ClinicOrganizationList)
+            LoadClinicOrganization(row.GetClinicOrganizationRows, objOrganization.ClinicOrganizationList)
 
-            _entity.OrganizationList.Add(rowOrganization)
+            _entity.OrganizationList.Add(objOrganization)
         Next
     End Sub
 
@@ -580,11 +580,11 @@ Public Class OrganizationConvertor
     ''' on a loaded row it only marks the row Deleted.
     ''' </summary>
     Private Sub DeletetableOrganizationRow(OrganizationList As ServiceList(Of Organization), tableOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationDataTable)
-        For Each rowOrganization As Organization In If(OrganizationList, New ServiceList(Of Organization))
-            Dim tableOrganizationrow As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationRow = tableOrganization.FindByID(rowOrganization.ID)
-            If Not (tableOrganizationrow Is Nothing) Then
-                DeletetableClinicOrganizationRow(tableOrganizationrow.GetClinicOrganizationRows())
-                tableOrganizationrow.Delete()
+        For Each objOrganization As Organization In If(OrganizationList, New ServiceList(Of Organization))
+            Dim rowOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationRow = tableOrganization.FindByID(objOrganization.ID)
+            If Not (rowOrganization Is Nothing) Then
+                DeletetableClinicOrganizationRow(rowOrganization.GetClinicOrganizationRows())
+                rowOrganization.Delete()
             End If
         Next
     End Sub
@@ -603,42 +603,42 @@ Public Class OrganizationConvertor
     ''' Because deletions run last, an ID present in both lists ends up deleted.
     ''' </summary>
     Private Sub LoadOrganizationList(tableOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationDataTable)
-        For Each rowOrganization As Organization In If(_entity.OrganizationList, New ServiceList(Of Organization))
+        For Each objOrganization As Organization In If(_entity.OrganizationList, New ServiceList(Of Organization))
 
             ' Select Case True takes the first true case, so an object flagged both new and
             ' changed is treated as new. An object with neither flag leaves its row untouched
             ' but still has its links applied.
             Select Case True
-                Case rowOrganization.isNew
+                Case objOrganization.isNew
                     ' A new object whose ID already has a row updates that row instead of
                     ' adding one. Adding a second row with the same key would break the
                     ' primary key constraint.
-                    Dim tableOrganizationrow As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationRow = tableOrganization.FindByID(rowOrganization.ID)
-                    If tableOrganizationrow Is Nothing Then
+                    Dim rowOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationRow = tableOrganization.FindByID(objOrganization.ID)
+                    If rowOrganization Is Nothing Then
                         ' The row is filled before it is added, because adding it checks the
                         ' key and column constraints.
-                        tableOrganizationrow = CType(tableOrganization.NewRow, TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationRow)
-                        UpdatetableOrganizationRow(tableOrganizationrow, rowOrganization)
-                        tableOrganization.AddOrganizationRow(tableOrganizationrow)
+                        rowOrganization = CType(tableOrganization.NewRow, TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationRow)
+                        UpdatetableOrganizationRow(rowOrganization, objOrganization)
+                        tableOrganization.AddOrganizationRow(rowOrganization)
                     Else
-                        UpdatetableOrganizationRow(tableOrganizationrow, rowOrganization)
+                        UpdatetableOrganizationRow(rowOrganization, objOrganization)
                     End If
 
-                Case rowOrganization.isChanged
+                Case objOrganization.isChanged
                     ' A changed object with no matching row is skipped, and no row is created
                     ' for it.
-                    Dim tableOrganizationrow As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationRow = tableOrganization.FindByID(rowOrganization.ID)
-                    If tableOrganizationrow IsNot Nothing Then
-                        UpdatetableOrganizationRow(tableOrganizationrow, rowOrganization)
+                    Dim rowOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.OrganizationRow = tableOrganization.FindByID(objOrganization.ID)
+                    If rowOrganization IsNot Nothing Then
+                        UpdatetableOrganizationRow(rowOrganization, objOrganization)
                     End If
 
             End Select
 
             ' Links are written only when the organization has a row, so the links of a
             ' skipped changed organization are dropped.
-            If tableOrganization.FindByID(rowOrganization.ID) IsNot Nothing Then
+            If tableOrganization.FindByID(objOrganization.ID) IsNot Nothing Then
                 Dim tableClinicOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationDataTable = CType(tableOrganization.DataSet, TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset).ClinicOrganization
-                LoadClinicOrganizationList(rowOrganization.ClinicOrganizationList, rowOrganization.ClinicOrganizationDeletedList, tableClinicOrganization)
+                LoadClinicOrganizationList(objOrganization.ClinicOrganizationList, objOrganization.ClinicOrganizationDeletedList, tableClinicOrganization)
             End If
         Next
 
@@ -651,14 +651,14 @@ Public Class OrganizationConvertor
     ''' </summary>
     Private Sub LoadClinicOrganization(rows() As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationRow, ClinicOrganizationList As ServiceList(Of ClinicOrganization))
         For Each row As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationRow In rows
-            Dim rowClinicOrganization As New ClinicOrganization()
-            rowClinicOrganization.ID = row.ID
-            rowClinicOrganization.Cln_ID = row.Cln_ID
-            rowClinicOrganization.Org_ID = row.Org_ID
-            rowClinicOrganization.InsertStfpID = row.InsertStfpID
-            rowClinicOrganization.InsertDt = row.InsertDt
+            Dim objClinicOrganization As New ClinicOrganization()
+            objClinicOrganization.ID = row.ID
+            objClinicOrganization.Cln_ID = row.Cln_ID
+            objClinicOrganization.Org_ID = row.Org_ID
+            objClinicOrganization.InsertStfpID = row.InsertStfpID
+            objClinicOrganization.InsertDt = row.InsertDt
 
-            ClinicOrganizationList.Add(rowClinicOrganization)
+            ClinicOrganizationList.Add(objClinicOrganization)
         Next
     End Sub
 
@@ -685,10 +685,10 @@ Public Class OrganizationConvertor
     ''' the owning organization's links. IDs with no row are skipped.
     ''' </summary>
     Private Sub DeletetableClinicOrganizationRow(ClinicOrganizationList As ServiceList(Of ClinicOrganization), tableClinicOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationDataTable)
-        For Each rowClinicOrganization As ClinicOrganization In If(ClinicOrganizationList, New ServiceList(Of ClinicOrganization))
-            Dim tableClinicOrganizationrow As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationRow = tableClinicOrganization.FindByID(rowClinicOrganization.ID)
-            If Not (tableClinicOrganizationrow Is Nothing) Then
-                tableClinicOrganizationrow.Delete()
+        For Each objClinicOrganization As ClinicOrganization In If(ClinicOrganizationList, New ServiceList(Of ClinicOrganization))
+            Dim rowClinicOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationRow = tableClinicOrganization.FindByID(objClinicOrganization.ID)
+            If Not (rowClinicOrganization Is Nothing) Then
+                rowClinicOrganization.Delete()
             End If
         Next
     End Sub
@@ -708,28 +708,28 @@ Public Class OrganizationConvertor
     ''' run after all adds and updates.
     ''' </summary>
     Private Sub LoadClinicOrganizationList(ClinicOrganizationList As ServiceList(Of ClinicOrganization), ClinicOrganizationDeletedList As ServiceList(Of ClinicOrganization), tableClinicOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationDataTable)
-        For Each rowClinicOrganization As ClinicOrganization In If(ClinicOrganizationList, New ServiceList(Of ClinicOrganization))
+        For Each objClinicOrganization As ClinicOrganization In If(ClinicOrganizationList, New ServiceList(Of ClinicOrganization))
 
             Select Case True
-                Case rowClinicOrganization.isNew
-                    Dim tableClinicOrganizationrow As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationRow = tableClinicOrganization.FindByID(rowClinicOrganization.ID)
-                    If tableClinicOrganizationrow Is Nothing Then
-                        tableClinicOrganizationrow = CType(tableClinicOrganization.NewRow, TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationRow)
-                        UpdatetableClinicOrganizationRow(tableClinicOrganizationrow, rowClinicOrganization)
-                        tableClinicOrganization.AddClinicOrganizationRow(tableClinicOrganizationrow)
+                Case objClinicOrganization.isNew
+                    Dim rowClinicOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationRow = tableClinicOrganization.FindByID(objClinicOrganization.ID)
+                    If rowClinicOrganization Is Nothing Then
+                        rowClinicOrganization = CType(tableClinicOrganization.NewRow, TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationRow)
+                        UpdatetableClinicOrganizationRow(rowClinicOrganization, objClinicOrganization)
+                        tableClinicOrganization.AddClinicOrganizationRow(rowClinicOrganization)
                     Else
-                        UpdatetableClinicOrganizationRow(tableClinicOrganizationrow, rowClinicOrganization)
+                        UpdatetableClinicOrganizationRow(rowClinicOrganization, objClinicOrganization)
                     End If
 
-                Case rowClinicOrganization.isChanged
-                    Dim tableClinicOrganizationrow As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationRow = tableClinicOrganization.FindByID(rowClinicOrganization.ID)
-                    If tableClinicOrganizationrow IsNot Nothing Then
-                        UpdatetableClinicOrganizationRow(tableClinicOrganizationrow, rowClinicOrganization)
+                Case objClinicOrganization.isChanged
+                    Dim rowClinicOrganization As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationDataset.ClinicOrganizationRow = tableClinicOrganization.FindByID(objClinicOrganization.ID)
+                    If rowClinicOrganization IsNot Nothing Then
+                        UpdatetableClinicOrganizationRow(rowClinicOrganization, objClinicOrganization)
                     End If
 
             End Select
 
-            tableClinicOrganization.FindByID(rowClinicOrganization.ID)
+            tableClinicOrganization.FindByID(objClinicOrganization.ID)
 
         Next
         DeletetableClinicOrganizationRow(ClinicOrganizationDeletedList, tableClinicOrganization)

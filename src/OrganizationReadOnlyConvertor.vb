@@ -38,25 +38,25 @@ Public Class OrganizationReadOnlyConvertor
     ''' </summary>
     Private Sub LoadOrganizationReadOnly(tableOrganizationReadOnly As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationReadOnlyDataset.OrganizationReadOnlyDataTable)
         For Each row As TALMEBEX.Services.SystemAdministration.Datasets.OrganizationReadOnlyDataset.OrganizationReadOnlyRow In tableOrganizationReadOnly.Rows
-            Dim rowOrganizationReadOnly As New OrganizationReadOnly()
-            rowOrganizationReadOnly.ID = row.ID
-            rowOrganizationReadOnly.Name = row.Name
-            rowOrganizationReadOnly.OrganizationTypeCd = row.OrganizationTypeCd
+            Dim objOrganizationReadOnly As New OrganizationReadOnly()
+            objOrganizationReadOnly.ID = row.ID
+            objOrganizationReadOnly.Name = row.Name
+            objOrganizationReadOnly.OrganizationTypeCd = row.OrganizationTypeCd
             ' A null column becomes Guid.Empty rather than an empty Nullable. A row without a
             ' clinic can then be told apart only by comparing with Guid.Empty.
             If (row.IsCln_IDNull()) Then
-                rowOrganizationReadOnly.Cln_ID = New Nullable(Of Guid)(Guid.Empty)
+                objOrganizationReadOnly.Cln_ID = New Nullable(Of Guid)(Guid.Empty)
             Else
-                rowOrganizationReadOnly.Cln_ID = New Nullable(Of Guid)(row.Cln_ID)
+                objOrganizationReadOnly.Cln_ID = New Nullable(Of Guid)(row.Cln_ID)
             End If
             If (row.IsWICUseCdNull()) Then
-                rowOrganizationReadOnly.WICUseCd = String.Empty
+                objOrganizationReadOnly.WICUseCd = String.Empty
             Else
-                rowOrganizationReadOnly.WICUseCd = row.WICUseCd
+                objOrganizationReadOnly.WICUseCd = row.WICUseCd
             End If
-            rowOrganizationReadOnly.Status = row.Status
+            objOrganizationReadOnly.Status = row.Status
 
-            _entity.OrganizationReadOnlyList.Add(rowOrganizationReadOnly)
+            _entity.OrganizationReadOnlyList.Add(objOrganizationReadOnly)
         Next
     End Sub
 
