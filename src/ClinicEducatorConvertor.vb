@@ -131,11 +131,9 @@ Public Class ClinicEducatorConvertor
 
     Private Sub LoadClinicEducatorList(ByVal tableClinicEducator As ClinicEducatorDataset.ClinicEducatorDataTable)
         For Each obj As ClinicEducator In If(_entity.ClinicEducatorList, New ServiceList(Of ClinicEducator))
-            Dim bAddObject As Boolean = True
-
-            ' bAddObject is always True, so this tests obj.isNew. A new object whose ID already
-            ' has a row updates that row rather than adding a second row with the same key.
-            If bAddObject = obj.isNew Then
+            ' A new object whose ID already has a row updates that row rather than adding a
+            ' second row with the same key.
+            If obj.isNew Then
                 Dim row As ClinicEducatorDataset.ClinicEducatorRow
                 row = tableClinicEducator.FindByID(obj.ID)
                 If row Is Nothing Then
@@ -145,7 +143,7 @@ Public Class ClinicEducatorConvertor
                 Else
                     UpdatetableClinicEducatorRow(row, obj)
                 End If
-            ElseIf bAddObject = obj.isChanged Then
+            ElseIf obj.isChanged Then
                 Dim row As ClinicEducatorDataset.ClinicEducatorRow
                 row = tableClinicEducator.FindByID(obj.ID)
                 If row IsNot Nothing Then UpdatetableClinicEducatorRow(row, obj)

@@ -126,8 +126,6 @@ Public Class ClinicStaffingProfileConvertor
 						UpdatetableClinicStaffingRow(row, obj)
 					End If
 			End Select
-
-			Dim thisrow As ClinicStaffingProfileDataset.ClinicStaffingRow = tableClinicStaffing.FindByID(obj.ID)
 		Next
 		' Deletion runs after adds and updates, so an item in both lists ends with its row
 		' deleted.

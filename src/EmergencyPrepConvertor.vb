@@ -58,7 +58,7 @@ Public Class EmergencyPrepConvertor
 
         ' The table must hold no rows in Deleted state, since reading a field of a deleted row
         ' throws.
-        For Each rowStateRx As EmergencyPrepDataSet.StateRxRow In CType(tableStateRx, DataTable).Rows
+        For Each rowStateRx As EmergencyPrepDataSet.StateRxRow In tableStateRx.Rows
             Dim objStateRx As New StateRx()
 
             objStateRx.ID = rowStateRx.ID
@@ -133,7 +133,7 @@ Public Class EmergencyPrepConvertor
     ''' </summary>
     Private Sub LoadFI(ByVal tableFI As EmergencyPrepDataSet.FIDataTable)
 
-        For Each rowFI As EmergencyPrepDataSet.FIRow In CType(tableFI, DataTable).Rows
+        For Each rowFI As EmergencyPrepDataSet.FIRow In tableFI.Rows
 
             Dim objFI As New FI()
 
@@ -531,8 +531,8 @@ Public Class EmergencyPrepConvertor
             If Not (tableFI.FindByID(obj.ID) Is Nothing) Then
                 ' The MFIGrouping table is reached through the FI table's DataSet, so tableFI must
                 ' belong to an EmergencyPrepDataSet.
-                Dim dr As EmergencyPrepDataSet = CType(tableFI.DataSet, EmergencyPrepDataSet)
-                Dim tableMFIGrouping As EmergencyPrepDataSet.MFIGroupingDataTable = dr.MFIGrouping
+                Dim thisDataset As EmergencyPrepDataSet = CType(tableFI.DataSet, EmergencyPrepDataSet)
+                Dim tableMFIGrouping As EmergencyPrepDataSet.MFIGroupingDataTable = thisDataset.MFIGrouping
 
                 LoadMFIGroupingList(obj.MFIGroupingList, obj.MFIGroupingDeletedList, tableMFIGrouping)
 
@@ -677,8 +677,6 @@ Public Class EmergencyPrepConvertor
                         UpdatetableMFIGroupingRow(row, obj)
                     End If
             End Select
-            Dim rowMFIGrouping As EmergencyPrepDataSet.MFIGroupingRow = tableMFIGrouping.FindByID(obj.ID)
-
         Next
         ' Runs after the upserts, so a grouping present in both lists ends up deleted.
         DeletetableMFIGroupingRow(MFIGroupingDeletedList, tableMFIGrouping)

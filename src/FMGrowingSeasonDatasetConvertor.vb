@@ -387,7 +387,6 @@ Public Class FMGrowingSeasonDatasetConvertor
                         UpdatetableFMGrowingSeasonCountyRow(row, _obj)
                     End If
             End Select
-            Dim objFMGrowingSeasonCountyparent As FMGrowingSeasonDataset.FMGrowingSeasonCountyRow = tableFMGrowingSeasonCounty.FindByID(_obj.ID)
         Next
         ' County deletions run after the inserts and updates for the same season.
         DeletetableFMGrowingSeasonCountyRow(FMGrowingSeasonCountyDeletedList, tableFMGrowingSeasonCounty)
@@ -630,7 +629,6 @@ Public Class FMGrowingSeasonDatasetConvertor
                         UpdatetableFMAgencyGrowingSeasonDetailRow(row, _obj)
                     End If
             End Select
-            Dim objFMAgencyGrowingSeasonDetailparent As FMGrowingSeasonDataset.FMAgencyGrowingSeasonDetailRow = tableFMAgencyGrowingSeasonDetail.FindByID(_obj.ID)
         Next
         ' Detail deletions follow the inserts and updates for this header.
         DeletetableFMAgencyGrowingSeasonDetailRow(FMAgencyGrowingSeasonDetailDeletedList, tableFMAgencyGrowingSeasonDetail)

@@ -165,7 +165,6 @@ Public Class NutritionEdTopicConvertor
                     ' never added.
                     If row IsNot Nothing Then UpdatetableNutritionEducationTopicRow(row, obj)
             End Select
-            Dim dummy As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEdTopicsDataset.NutritionEducationTopicRow = tableNutritionEducationTopic.FindByID(obj.ID)
         Next
         DeletetableNutritionEducationTopicRow(_entity.NutritionEducationTopicDeletedList, tableNutritionEducationTopic)
     End Sub

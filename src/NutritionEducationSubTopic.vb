@@ -107,42 +107,42 @@ Public Class NutritionEducationSubTopicConvertor
         ' Reading a deleted row throws DeletedRowInaccessibleException.
         For Each rowSubTopicNutritionEducationTopic As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEducationSubTopicDataset.SubTopicNutritionEducationTopicRow In tableSubTopicNutritionEducationTopic.Rows
 
-            Dim newNutritionEducationSubTopic As New SubTopicNutritionEducationTopic
+            Dim newSubTopicNutritionEducationTopic As New SubTopicNutritionEducationTopic
 
             'ID
-            newNutritionEducationSubTopic.ID = rowSubTopicNutritionEducationTopic.ID
+            newSubTopicNutritionEducationTopic.ID = rowSubTopicNutritionEducationTopic.ID
             'Name
-            newNutritionEducationSubTopic.Name = rowSubTopicNutritionEducationTopic.Name
+            newSubTopicNutritionEducationTopic.Name = rowSubTopicNutritionEducationTopic.Name
             'InfantIn
-            newNutritionEducationSubTopic.InfantIn = rowSubTopicNutritionEducationTopic.InfantIn
+            newSubTopicNutritionEducationTopic.InfantIn = rowSubTopicNutritionEducationTopic.InfantIn
             'ChildIn
-            newNutritionEducationSubTopic.ChildIn = rowSubTopicNutritionEducationTopic.ChildIn
+            newSubTopicNutritionEducationTopic.ChildIn = rowSubTopicNutritionEducationTopic.ChildIn
             'PregnantIn
-            newNutritionEducationSubTopic.PregnantIn = rowSubTopicNutritionEducationTopic.PregnantIn
+            newSubTopicNutritionEducationTopic.PregnantIn = rowSubTopicNutritionEducationTopic.PregnantIn
             'BreastfeedingIn
-            newNutritionEducationSubTopic.BreastfeedingIn = rowSubTopicNutritionEducationTopic.BreastfeedingIn
+            newSubTopicNutritionEducationTopic.BreastfeedingIn = rowSubTopicNutritionEducationTopic.BreastfeedingIn
             'NotBreastfeedingIn
-            newNutritionEducationSubTopic.NotBreastfeedingIn = rowSubTopicNutritionEducationTopic.NotBreastfeedingIn
+            newSubTopicNutritionEducationTopic.NotBreastfeedingIn = rowSubTopicNutritionEducationTopic.NotBreastfeedingIn
             'DisplaySeqNr
-            newNutritionEducationSubTopic.DisplaySeqNr = rowSubTopicNutritionEducationTopic.DisplaySeqNr
+            newSubTopicNutritionEducationTopic.DisplaySeqNr = rowSubTopicNutritionEducationTopic.DisplaySeqNr
             'Status
-            newNutritionEducationSubTopic.Status = rowSubTopicNutritionEducationTopic.Status
+            newSubTopicNutritionEducationTopic.Status = rowSubTopicNutritionEducationTopic.Status
             'InsertStfpID
-            newNutritionEducationSubTopic.InsertStfpID = rowSubTopicNutritionEducationTopic.InsertStfpID
+            newSubTopicNutritionEducationTopic.InsertStfpID = rowSubTopicNutritionEducationTopic.InsertStfpID
             'InsertDt
-            newNutritionEducationSubTopic.InsertDt = rowSubTopicNutritionEducationTopic.InsertDt
+            newSubTopicNutritionEducationTopic.InsertDt = rowSubTopicNutritionEducationTopic.InsertDt
             'ModifyStfpID
-            newNutritionEducationSubTopic.ModifyStfpID = rowSubTopicNutritionEducationTopic.ModifyStfpID
+            newSubTopicNutritionEducationTopic.ModifyStfpID = rowSubTopicNutritionEducationTopic.ModifyStfpID
             'ModifyDt
-            newNutritionEducationSubTopic.ModifyDt = rowSubTopicNutritionEducationTopic.ModifyDt
+            newSubTopicNutritionEducationTopic.ModifyDt = rowSubTopicNutritionEducationTopic.ModifyDt
 
             ' Subtopics come from the relation's child rows, so each topic's list holds only
             ' its own children. The three-level tree is built one topic at a time.
-            LoadNutritionEducationSubTopic(rowSubTopicNutritionEducationTopic.GetNutritionEducationSubTopicRows, newNutritionEducationSubTopic.NutritionEducationSubTopicList)
+            LoadNutritionEducationSubTopic(rowSubTopicNutritionEducationTopic.GetNutritionEducationSubTopicRows, newSubTopicNutritionEducationTopic.NutritionEducationSubTopicList)
 
             ' Topics are appended in table row order. DisplaySeqNr is copied but not used for
             ' sorting here.
-            _entity.SubTopicNutritionEducationTopicList.Add(newNutritionEducationSubTopic)
+            _entity.SubTopicNutritionEducationTopicList.Add(newSubTopicNutritionEducationTopic)
         Next
     End Sub
 
@@ -256,12 +256,10 @@ Public Class NutritionEducationSubTopicConvertor
         ' Only the current list is walked here. Items in the deleted list are handled once at
         ' the end, after every add and update.
         For Each objSubTopicNutritionEducationTopic As SubTopicNutritionEducationTopic In If(_entity.SubTopicNutritionEducationTopicList, New ServiceList(Of SubTopicNutritionEducationTopic))
-            Dim createRow As Boolean = True
-            ' createRow is always True, so this test is simply whether the object is new. A
-            ' new object whose ID already has a row in the table overwrites that row instead
+            ' A new object whose ID already has a row in the table overwrites that row instead
             ' of adding a second one. Adding a second row with the same primary key would
             ' throw a ConstraintException.
-            If createRow = objSubTopicNutritionEducationTopic.isNew Then
+            If objSubTopicNutritionEducationTopic.isNew Then
                 'Add
                 Dim rowSubTopicNutritionEducationTopic As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEducationSubTopicDataset.SubTopicNutritionEducationTopicRow
                 rowSubTopicNutritionEducationTopic = tableSubTopicNutritionEducationTopic.FindByID(objSubTopicNutritionEducationTopic.ID)
@@ -281,7 +279,7 @@ Public Class NutritionEducationSubTopicConvertor
                 ' Only changed objects are written back. An object that is neither new nor
                 ' changed leaves its row untouched. A changed object with no matching row is
                 ' skipped silently and is never added.
-                If createRow = objSubTopicNutritionEducationTopic.isChanged Then
+                If objSubTopicNutritionEducationTopic.isChanged Then
                     'Update
                     Dim rowSubTopicNutritionEducationTopic As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEducationSubTopicDataset.SubTopicNutritionEducationTopicRow
                     rowSubTopicNutritionEducationTopic = tableSubTopicNutritionEducationTopic.FindByID(objSubTopicNutritionEducationTopic.ID)
@@ -450,8 +448,7 @@ Public Class NutritionEducationSubTopicConvertor
         ' Subtopics are written first, and then each one's counseling points, so a counseling
         ' point is always written after its parent row exists.
         For Each objNutritionEducationSubTopic As NutritionEducationSubTopic In If(NutritionEducationSubTopicList, New ServiceList(Of NutritionEducationSubTopic))
-            Dim createRow As Boolean = True
-            If createRow = objNutritionEducationSubTopic.isNew Then
+            If objNutritionEducationSubTopic.isNew Then
                 'Add
                 Dim rowNutritionEducationSubTopic As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEducationSubTopicDataset.NutritionEducationSubTopicRow
                 ' The same rule applies as for topics: a new subtopic whose ID is already
@@ -469,7 +466,7 @@ Public Class NutritionEducationSubTopicConvertor
             Else
                 ' Only changed subtopics are written. A changed subtopic with no row is
                 ' dropped silently.
-                If createRow = objNutritionEducationSubTopic.isChanged Then
+                If objNutritionEducationSubTopic.isChanged Then
                     'Update
                     Dim rowNutritionEducationSubTopic As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEducationSubTopicDataset.NutritionEducationSubTopicRow
                     rowNutritionEducationSubTopic = tableNutritionEducationSubTopic.FindByID(objNutritionEducationSubTopic.ID)
@@ -629,10 +626,9 @@ Public Class NutritionEducationSubTopicConvertor
         ' Counseling points are written from the list in its own order, and the table receives
         ' new rows in that order.
         For Each objNutritionEducationCounselingPoint As NutritionEducationCounselingPoint In If(NutritionEducationCounselingPointList, New ServiceList(Of NutritionEducationCounselingPoint))
-            Dim createRow As Boolean = True
             ' A new counseling point overwrites an existing row with the same ID rather than
             ' adding a duplicate key.
-            If createRow = objNutritionEducationCounselingPoint.isNew Then
+            If objNutritionEducationCounselingPoint.isNew Then
                 'Add
                 Dim rowNutritionEducationCounselingPoint As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEducationSubTopicDataset.NutritionEducationCounselingPointRow
                 rowNutritionEducationCounselingPoint = tableNutritionEducationCounselingPoint.FindByID(objNutritionEducationCounselingPoint.ID)
@@ -648,7 +644,7 @@ Public Class NutritionEducationSubTopicConvertor
             Else
                 ' Only changed counseling points are written. A changed point without a row is
                 ' skipped.
-                If createRow = objNutritionEducationCounselingPoint.isChanged Then
+                If objNutritionEducationCounselingPoint.isChanged Then
                     'Update
                     Dim rowNutritionEducationCounselingPoint As TALMEBEX.Services.SystemAdministration.Datasets.NutritionEducationSubTopicDataset.NutritionEducationCounselingPointRow
                     rowNutritionEducationCounselingPoint = tableNutritionEducationCounselingPoint.FindByID(objNutritionEducationCounselingPoint.ID)

@@ -193,9 +193,6 @@ Public Class NutritionEducationTitleConvertor
 
             End Select
 
-            ' get the dataset row via the PK
-            Dim rowNutritionEdClass As NutritionEducationTitlesDataset.NutritionEdClassRow = tableNutritionEdClass.FindByID(obj.ID)
-
         Next
         ' Deletions run after adds and updates, so an ID found in both lists ends up deleted.
         DeletetableNutritionEdClassRow(_entity.NutritionEdClassDeletedList, tableNutritionEdClass)

@@ -112,11 +112,9 @@ Public Class ProgramParticipationConvertor
 
     Private Sub LoadProgramTypeList(tableProgramType As Datasets.ProgramParticipationDataset.ProgramTypeDataTable)
 
-        ' ischanged is always True, so the tests below mean isNew and isChanged. isNew is
-        ' checked first, so an item with both flags set is handled as new.
-        Dim ischanged = True
+        ' isNew is checked first, so an item with both flags set is handled as new.
         For Each ProgramTypeElement As ProgramType In If(_entity.ProgramTypeList, New ServiceList(Of ProgramType))
-            If ischanged = ProgramTypeElement.isNew Then
+            If ProgramTypeElement.isNew Then
                 Dim ProgramTypeUpdate As Datasets.ProgramParticipationDataset.ProgramTypeRow
                 ProgramTypeUpdate = tableProgramType.FindByID(ProgramTypeElement.ID)
                 ' A new item whose ID already has a row updates that row instead of adding a
@@ -130,7 +128,7 @@ Public Class ProgramParticipationConvertor
                 Else
                     UpdatetableProgramTypeRow(ProgramTypeUpdate, ProgramTypeElement)
                 End If
-            ElseIf ischanged = ProgramTypeElement.isChanged Then
+            ElseIf ProgramTypeElement.isChanged Then
                 Dim ProgramTypeUpdate As Datasets.ProgramParticipationDataset.ProgramTypeRow
                 ProgramTypeUpdate = tableProgramType.FindByID(ProgramTypeElement.ID)
                 ' A changed item with no matching row is skipped, not added.
@@ -138,10 +136,6 @@ Public Class ProgramParticipationConvertor
                     UpdatetableProgramTypeRow(ProgramTypeUpdate, ProgramTypeElement)
                 End If
             End If
-            Dim ProgramTypeFind As Datasets.ProgramParticipationDataset.ProgramTypeRow
-
-            ProgramTypeFind = tableProgramType.FindByID(ProgramTypeElement.ID)
-
         Next
 
         ' Deletions run after the upserts, so an item in both lists ends up deleted.
