@@ -19,18 +19,14 @@ Public Class BFPCSetupDatasetEntity
         End Set
     End Property
 
-    ''' <summary>
-    ''' Visual Basic names are case-insensitive, so _sessionID in the accessors is this same
-    ''' field.
-    ''' </summary>
     Private _SessionID As Guid
     <DataMember()> _
     Public Overridable Property SessionID() As Guid
         Get
-            Return _sessionID
+            Return _SessionID
         End Get
         Set(ByVal value As Guid)
-            _sessionID = value
+            _SessionID = value
         End Set
     End Property
 

@@ -225,8 +225,7 @@ Public Class BFPeerCounselor
     End Property
 
     ''' <summary>
-    ''' Replaced with the current UTC time when saved as new or changed. Date and DateTime are
-    ''' the same type.
+    ''' Replaced with the current UTC time when saved as new or changed.
     ''' </summary>
     Private _ModifyDt As DateTime
     <DataMember()> _
@@ -234,7 +233,7 @@ Public Class BFPeerCounselor
         Get
             Return Me._ModifyDt
         End Get
-        Set(ByVal value As Date)
+        Set(ByVal value As DateTime)
             Me._ModifyDt = value
         End Set
     End Property

@@ -199,8 +199,7 @@ Public Class NutritionEducationSubTopicConvertor
             ' equality to detect "never modified".
             row.ModifyDt = Date.UtcNow
         Else
-            ' An unchanged object keeps its ModifyDt. This branch is reached only when a new
-            ' row already existed, because unchanged objects are otherwise never written.
+            ' An unchanged object keeps its ModifyDt.
             row.ModifyDt = obj.ModifyDt
         End If
 
@@ -860,7 +859,7 @@ End Class '" NutritionEducationSubTopicDatasetEntity "
 
 #End Region
 
-#Region "Construktors"
+#Region "Constructors"
 #End Region
 
 End Class

@@ -124,7 +124,7 @@ Public Class NutritionEducationTopicPamphletsConvertor
     End Sub
 
     ''' <summary>
-    ''' Deletes every row passed in, with no lookup. Nothing in the shown code calls this
+    ''' Deletes every row passed in, with no lookup. Nothing in this class calls this
     ''' overload.
     ''' </summary>
     Private Sub DeletetableNETopicPamphletRow(ByVal rows() As NETopicPamphletRow)

@@ -17,7 +17,7 @@ Public Class WaitListConvertor
 
 #End Region
 
-#Region "Construtor"
+#Region "Constructor"
     Public Sub New()
 
     End Sub

@@ -16,8 +16,8 @@ Public Class WaitlistDatasetEntity
     Private _sessionID As Guid
     Private _ServiceMessages As New ServiceList(Of String)
     ''' <summary>
-    ''' Both lists start empty rather than Nothing. WaitListConvertor iterates them without a null
-    ''' check, so setting either to Nothing makes saving throw.
+    ''' Both lists start empty rather than Nothing. WaitListConvertor reads a list set to Nothing
+    ''' as empty.
     ''' </summary>
     Private _WaitListCriteriaList As New ServiceList(Of WaitListCriteria)
     ''' <summary>
